@@ -39,6 +39,7 @@ Public Class AutoWatch
     Private objListViewTemp As ListView
 
     Private arAddedData As ArrayList
+    Private arWatchers As New ArrayList
 
 
     Public WriteOnly Property WatchDir() As String()
@@ -77,6 +78,7 @@ Public Class AutoWatch
 
         InitListViewWatch()
         InitThreadWatch()
+        AddHandler StopWatching, AddressOf StopWatch
     End Sub
 
     Private Sub InitListViewWatch()
@@ -138,6 +140,14 @@ Public Class AutoWatch
         trd.Abort()
         trd = Nothing
     End Sub
+    Private Sub StopWatch()
+        RemoveHandler StopWatching, AddressOf StopWatch
+        For Each fsWatcher As FileSystemWatcher In arWatchers
+            fsWatcher.EnableRaisingEvents = False
+            fsWatcher.Dispose()
+        Next
+        arWatchers.Clear()
+    End Sub
     Private Sub InitThreadWatch()
         Try
             trd = New Thread(New ThreadStart(AddressOf Watch))
@@ -150,7 +160,7 @@ Public Class AutoWatch
         Catch ex As Exception
         End Try
     End Sub
-    <Security.Permissions.PermissionSetAttribute(Security.Permissions.SecurityAction.Demand, Name:="FullTrust")> _
+    <System.Security.Permissions.PermissionSetAttribute(System.Security.Permissions.SecurityAction.Demand, Name:="FullTrust")> _
     Private Sub Watch()
         Dim sDirAttr As String = ""
         Dim sWatchDirItem As String
@@ -197,6 +207,7 @@ Public Class AutoWatch
                     AddHandler fsWatcher.Renamed, AddressOf OnRenamed
 
                     fsWatcher.EnableRaisingEvents = True
+                    arWatchers.Add(fsWatcher)
                 End If
             Next
         Catch ex As Exception

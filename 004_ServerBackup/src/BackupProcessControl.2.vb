@@ -14,8 +14,6 @@ Imports System.Threading
 Partial Public Class BackupProcessControl
     Inherits System.Windows.Forms.UserControl
 
-    Public Property objLog As logfile
-
     Dim arTaskOptions As New ArrayList()
     ''' <summary>
     ''' -1 means no task row has been assigned yet. Every Form1.lvTasks lookup in this control
@@ -142,10 +140,6 @@ Partial Public Class BackupProcessControl
     Dim bFullBackup As Boolean = False
 
 #End Region
-
-    Public Property LAST_RUN_TIME() As String
-    Public Property RESULT() As String
-    Public Property NEXT_RUN() As String
 
     Public Property FTPServer() As String
         Get

@@ -237,6 +237,9 @@ Partial Public Class BackupProcessControl
     Public Event StartStop_Click As StartStop_ClickEventHandler
     Public Event Cancel_Click As Cancel_ClickEventHandler
     Public Event ReloadTasks As ReloadTasksEventHandler
+    Public Delegate Sub StartStop_ClickEventHandler(ByVal sender As Object, ByVal e As EventArgs)
+    Public Delegate Sub Cancel_ClickEventHandler(ByVal sender As Object, ByVal e As EventArgs)
+    Public Delegate Sub ReloadTasksEventHandler(ByVal sender As Object, ByVal e As EventArgs)
 
 
     Private arShadowedFiles As ArrayList

@@ -51,7 +51,7 @@ Partial Public Class Form1
                             ' iCount is the index of the item just added.
                             RecentListsToolStripMenuItem.DropDownItems(iCount).Name = sListName
                             RecentListsToolStripMenuItem.DropDownItems(iCount).Tag = sListPath
-                            AddHandler RecentListsToolStripMenuItem.DropDownItems(iCount).Click, AddressOf ClickHandler1
+                            AddHandler RecentListsToolStripMenuItem.DropDownItems(iCount).Click, AddressOf RecentListsClick
                             iCount = iCount + 1
                         End If
                         ' At most 9 recent lists are shown.
@@ -88,7 +88,7 @@ Partial Public Class Form1
                             RecentTasksToolStripMenuItem.DropDownItems.Add(sTaskName)
                             RecentTasksToolStripMenuItem.DropDownItems(iCount).Name = sTaskName
                             RecentTasksToolStripMenuItem.DropDownItems(iCount).Tag = sTaskFilePath
-                            AddHandler RecentTasksToolStripMenuItem.DropDownItems(iCount).Click, AddressOf ClickHandler2
+                            AddHandler RecentTasksToolStripMenuItem.DropDownItems(iCount).Click, AddressOf RecentTasksClick
                             iCount = iCount + 1
                         End If
                         ' At most 10 recent tasks are shown, one more than the recent lists.
@@ -178,7 +178,7 @@ Partial Public Class Form1
         ExitApplication()
     End Sub
 
-    Private Sub ToolStripMenuItemOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemOpen.Click
+    Private Sub ToolStripMenuItemOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemOpen.Click, NotifyIcon1.MouseDoubleClick
         My.Application.OpenForms("Form1").Show()
         My.Application.OpenForms("Form1").WindowState = FormWindowState.Normal
         My.Application.OpenForms("Form1").BringToFront()
@@ -259,7 +259,7 @@ Partial Public Class Form1
         End Try
     End Sub
 
-    Private Sub ToolStripButtonEditTask_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonEditTask.Click
+    Private Sub ToolStripButtonEditTask_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonEditTask.Click, EditTaskToolStripMenuItem1.Click, EditTasToolStripMenuItem.Click
         EditSelectedTask()
     End Sub
 
@@ -576,14 +576,14 @@ Partial Public Class Form1
         Return iImageIndexFilePaths - 1
     End Function
 
-    Private Sub ToolStripButtonMoveDown_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonMoveDown.Click
+    Private Sub ToolStripButtonMoveDown_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonMoveDown.Click, MoveDownToolStripMenuItem.Click
         Try
             MoveDown()
         Catch ex As Exception
         End Try
     End Sub
 
-    Private Sub ToolStripButtonMoveUp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonMoveUp.Click
+    Private Sub ToolStripButtonMoveUp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonMoveUp.Click, MoveUpToolStripMenuItem.Click
         Try
             MoveUp()
         Catch ex As Exception
@@ -614,6 +614,38 @@ Partial Public Class Form1
             ' Select the cloned item.
             clonedItem.Selected = True
             ' Stripes are redone because the indexes changed.
+            For Each ls As ListViewItem In lvTasks.Items
+                If ls.Index Mod 2 <> 0 Then
+                    ls.BackColor = Color.LightGray
+                Else
+                    ls.BackColor = Color.White
+                End If
+            Next
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub MoveDown()
+        Try
+            If lvTasks.Items.Count <= 1 Then Exit Sub
+            ' Only the first selected row is moved.
+            Dim iListIndex As Integer = lvTasks.SelectedIndices(0)
+            If iListIndex = lvTasks.Items.Count - 1 Then Exit Sub
+
+            Dim clonedItem As ListViewItem
+
+            ' The mirror of MoveUp: the clone goes in below the next row, then the original is
+            ' removed.
+            clonedItem = DirectCast(lvTasks.SelectedItems(0).Clone(), ListViewItem)
+
+            ' Add the cloned item to one index below the original.
+            lvTasks.Items.Insert(iListIndex + 2, clonedItem)
+
+            ' Remove the original item.
+            lvTasks.SelectedItems(0).Remove()
+
+            ' Select the cloned item.
+            clonedItem.Selected = True
             For Each ls As ListViewItem In lvTasks.Items
                 If ls.Index Mod 2 <> 0 Then
                     ls.BackColor = Color.LightGray

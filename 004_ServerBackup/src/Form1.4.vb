@@ -108,17 +108,19 @@ Partial Public Class Form1
 
     '#########################################################################################################################
     'mouse hover for toolstripbutton
-    Private Sub ToolStripButtonOptions_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripButtonOptions.MouseHover
-        ToolStripButtonOptions.ForeColor = Color.Black
+    Private Sub ToolStripButtonOptions_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripButtonOptions.MouseHover, _
+        ToolStripButtonAddExistingTask.MouseHover, ToolStripButtonClearTasks.MouseHover, ToolStripButtonEditTask.MouseHover, ToolStripButtonExit.MouseHover, ToolStripButtonMoveDown.MouseHover, ToolStripButtonMoveUp.MouseHover, ToolStripButtonNewTask.MouseHover, ToolStripButtonOpenTaskList.MouseHover, ToolStripButtonRefresh.MouseHover, ToolStripButtonRemoveTask.MouseHover, ToolStripButtonRestoreBackup.MouseHover, ToolStripButtonRunAllNow.MouseHover, ToolStripButtonRunTaskNow.MouseHover, ToolStripButtonSaveListAs.MouseHover, ToolStripButtonSaveTo.MouseHover, ToolStripButtonViewLog.MouseHover
+        DirectCast(sender, ToolStripItem).ForeColor = Color.Black
     End Sub
-    Private Sub ToolStripButtonOptions_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripButtonOptions.MouseLeave
-        ToolStripButtonOptions.ForeColor = Color.LightGray
+    Private Sub ToolStripButtonOptions_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripButtonOptions.MouseLeave, _
+        ToolStripButtonAddExistingTask.MouseLeave, ToolStripButtonClearTasks.MouseLeave, ToolStripButtonEditTask.MouseLeave, ToolStripButtonExit.MouseLeave, ToolStripButtonMoveDown.MouseLeave, ToolStripButtonMoveUp.MouseLeave, ToolStripButtonNewTask.MouseLeave, ToolStripButtonOpenTaskList.MouseLeave, ToolStripButtonRefresh.MouseLeave, ToolStripButtonRemoveTask.MouseLeave, ToolStripButtonRestoreBackup.MouseLeave, ToolStripButtonRunAllNow.MouseLeave, ToolStripButtonRunTaskNow.MouseLeave, ToolStripButtonSaveListAs.MouseLeave, ToolStripButtonSaveTo.MouseLeave, ToolStripButtonViewLog.MouseLeave
+        DirectCast(sender, ToolStripItem).ForeColor = Color.LightGray
     End Sub
-    Private Sub OptionsToolStripMenuItem1_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles OptionsToolStripMenuItem1.MouseHover
-        OptionsToolStripMenuItem1.ForeColor = Color.Black
+    Private Sub OptionsToolStripMenuItem1_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles OptionsToolStripMenuItem1.MouseHover, EditToolStripMenuItem.MouseHover, FileToolStripMenuItem1.MouseHover, HelpToolStripMenuItem1.MouseHover
+        DirectCast(sender, ToolStripItem).ForeColor = Color.Black
     End Sub
-    Private Sub OptionsToolStripMenuItem1_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles OptionsToolStripMenuItem1.MouseLeave
-        OptionsToolStripMenuItem1.ForeColor = Color.LightGray
+    Private Sub OptionsToolStripMenuItem1_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles OptionsToolStripMenuItem1.MouseLeave, EditToolStripMenuItem.MouseLeave, FileToolStripMenuItem1.MouseLeave, HelpToolStripMenuItem1.MouseLeave
+        DirectCast(sender, ToolStripItem).ForeColor = Color.LightGray
     End Sub
 
     '#########################################################################################################################
@@ -536,6 +538,56 @@ Partial Public Class Form1
         Check30DayTrialPeriod(False)
     End Sub
 
+    ''' <summary>
+    ''' A licence key is valid when its decrypted text, less this machine's "CpuId-" prefix, stands
+    ''' in LKEY. Otherwise the trial runs from the date kept under SBIDPath (written at the first
+    ''' start): the notice stays on and, at start, the trial warning while ShowTrialForm. After 30
+    ''' days the register dialog opens and the program ends when it is still not registered.
+    ''' </summary>
+    Private Sub Check30DayTrialPeriod(ByVal bAtStartup As Boolean)
+        Try
+            Dim sLkeyFile As String = ReadLicenceKey()
+            If sLkeyFile.Length > 30 Then
+                Dim enc As New Security
+                Dim sDecLkey As String = enc.DecryptString(sLkeyFile).Replace(CpuId & "-", "")
+                If sDecLkey.Length > 30 AndAlso InStr(LKEY, sDecLkey) > 0 Then IsAppRegistered = True
+            End If
+        Catch ex As Exception
+        End Try
+        If IsAppRegistered Then
+            SBIDVal = "REGISTERED"
+            bShowRegisterAlert = False
+            ToolStripTxtNotRegistered.Visible = False
+            Exit Sub
+        End If
+
+        ' A trial start that cannot be read counts as expired.
+        Dim iTrialDays As Long = 31
+        Try
+            Dim regKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(SBIDPath)
+            If IsNothing(regKey.GetValue("")) Then regKey.SetValue("", SBIDVal)
+            SBIDVal = CStr(regKey.GetValue(""))
+            regKey.Close()
+            iTrialDays = DateDiff(DateInterval.Day, CDate(SBIDVal), Now)
+        Catch ex As Exception
+        End Try
+
+        bShowRegisterAlert = True
+        ToolStripTxtNotRegistered.Visible = True
+        If iTrialDays > 30 Then
+            MsgBox("The 30 day trial period of " & PROGRAM_NAME & " has expired. Please register.", MsgBoxStyle.Exclamation, PROGRAM_NAME)
+            Dim frm As New register()
+            frm.ShowDialog()
+            If Not IsAppRegistered Then
+                ExitAppClicked = True
+                Application.Exit()
+            End If
+        ElseIf bAtStartup AndAlso ShowTrialForm() Then
+            Dim frm As New trialwarning()
+            frm.Show()
+        End If
+    End Sub
+
     '#########################################################################################################################
     'handle Help document call(s)
     Private Sub HowDoIToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HowDoIToolStripMenuItem1.Click
@@ -728,6 +780,175 @@ Partial Public Class Form1
             sw = Nothing
         Catch ex As Exception
         End Try
+    End Sub
+
+    '#########################################################################################################################
+    'task list menu and toolbar
+    Private Sub OpenTaskListToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenTaskListToolStripMenuItem.Click, ToolStripButtonOpenTaskList.Click
+        OpenTaskList()
+    End Sub
+    Private Sub SaveToToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveToToolStripMenuItem1.Click, ToolStripButtonSaveTo.Click
+        SaveTaskList(False)
+    End Sub
+    Private Sub SaveListAsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveListAsToolStripMenuItem.Click, ToolStripButtonSaveListAs.Click
+        SaveTaskList(True)
+    End Sub
+    Private Sub RefreshToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RefreshToolStripMenuItem.Click, ToolStripButtonRefresh.Click
+        ReloadTasksListView()
+    End Sub
+    Private Sub RemoveTaskToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RemoveTaskToolStripMenuItem.Click, ToolStripButtonRemoveTask.Click
+        RemoveSelectedTask()
+    End Sub
+
+    ''' <summary>
+    ''' Removes the first selected task with its schedules, its change monitor and its monitor list.
+    ''' </summary>
+    Private Sub RemoveSelectedTask()
+        Try
+            If lvTasks.SelectedItems.Count <= 0 Then Exit Sub
+            Dim sRowGUID As String = lvTasks.SelectedItems(0).SubItems(COL_GUID_NUM).Text
+            Call objSchedules.RemoveAtFirstDimension(sRowGUID)
+            lvTasks.SelectedItems(0).Remove()
+            For Each li As ListViewItem In lvTasks.Items
+                If li.Index Mod 2 Then
+                    li.BackColor = Color.LightGray
+                Else
+                    li.BackColor = Color.White
+                End If
+            Next
+            ArrayAutoWatch.Remove(sRowGUID.ToUpper)
+            SplitContainer1.Panel2.Controls.RemoveByKey("lv" & sRowGUID.ToUpper)
+            StatusStrip1.Items(0).Text = ""
+            ToolStripStatusLabelCountItems.Text = ""
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    '#########################################################################################################################
+    'run, restore and view the log of tasks
+    Private Sub RunTaskNowToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RunTaskNowToolStripMenuItem.Click, ToolStripButtonRunTaskNow.Click
+        For Each li As ListViewItem In lvTasks.SelectedItems
+            RunBackupTask(li.Index)
+        Next
+    End Sub
+    Private Sub RunAllNowToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RunAllNowToolStripMenuItem.Click, ToolStripButtonRunAllNow.Click
+        Try
+            If lvTasks.Items.Count <= 0 Then Exit Sub
+            RUN_ADDED_TASKS_CLICKED = True
+            If IsNothing(startBackup) Then
+                startBackup = New backupexecution
+                startBackup.Width = BACKUP_PROCESS_WIDTH
+                startBackup.Height = BACKUP_PROCESS_HEIGHT
+                startBackup.Show()
+            Else
+                startBackup.RunAllBackups()
+            End If
+            BackupProcessToolStripMenuItem.Enabled = True
+        Catch ex As Exception
+        End Try
+    End Sub
+    Private Sub RestoreToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RestoreToolStripMenuItem.Click, ToolStripButtonRestoreBackup.Click
+        Try
+            Dim objRestore As New restore
+            objRestore.Tag = System.Guid.NewGuid.ToString
+            objRestore.Width = RESTORE_WIDTH
+            objRestore.Height = RESTORE_HEIGHT
+            'the last backup file of the selected task
+            If lvTasks.SelectedItems.Count > 0 Then objRestore.SelectedFile = lvTasks.SelectedItems(0).SubItems(44).Text
+            objRestore.Show()
+            objRestore.BringToFront()
+        Catch ex As Exception
+        End Try
+    End Sub
+    Private Sub ViewLogToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ViewLogToolStripMenuItem.Click, ToolStripButtonViewLog.Click
+        Try
+            If lvTasks.SelectedItems.Count <= 0 Then Exit Sub
+            'the newest log of the task: <log folder>\<task name>_<start>.log
+            Dim sLogFile As String = ""
+            Dim sLogDir As String = lvTasks.SelectedItems(0).SubItems(26).Text
+            If IO.Directory.Exists(sLogDir) Then
+                For Each sFile As String In IO.Directory.GetFiles(sLogDir, lvTasks.SelectedItems(0).SubItems(1).Text & "_*.log")
+                    If sLogFile = "" OrElse IO.File.GetLastWriteTime(sFile) > IO.File.GetLastWriteTime(sLogFile) Then sLogFile = sFile
+                Next
+            End If
+            Dim loginfo As New loginfo
+            loginfo.Width = LOG_INFO_WIDTH
+            loginfo.Height = LOG_INFO_HEIGHT
+            loginfo.SelectedFile = sLogFile
+            loginfo.Show()
+            loginfo.BringToFront()
+        Catch ex As Exception
+        End Try
+    End Sub
+    Private Sub lvTasks_DragOver(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles lvTasks.DragOver
+        Try
+            ' DragDrop reads the list cached here.
+            objDragDropData = e.Data.GetData(DataFormats.FileDrop)
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    '#########################################################################################################################
+    'tray icon menu
+    Private Sub BackupProcessToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BackupProcessToolStripMenuItem.Click
+        If IsNothing(startBackup) Then Exit Sub
+        startBackup.Show()
+        startBackup.WindowState = FormWindowState.Normal
+        startBackup.BringToFront()
+    End Sub
+    Private Sub ShowAllToolStripMenuItemShowAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ShowAllToolStripMenuItemShowAll.Click
+        For Each frm As Form In New ArrayList(Application.OpenForms)
+            If Not frm Is Me Then frm.Show()
+        Next
+    End Sub
+    Private Sub ToolStripMenuItemHideAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemHideAll.Click
+        For Each frm As Form In New ArrayList(Application.OpenForms)
+            If Not frm Is Me Then frm.Hide()
+        Next
+    End Sub
+    Private Sub ContextMenuStrip1_Opening(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles ContextMenuStrip1.Opening
+        Try
+            ' One item a visible window, named after its text as RemoveFormFromContextMenu expects.
+            OpenedFormsToolStripMenuItem.DropDownItems.Clear()
+            For Each frm As Form In Application.OpenForms
+                If frm.Visible Then
+                    Dim item As ToolStripItem = OpenedFormsToolStripMenuItem.DropDownItems.Add(frm.Text)
+                    item.Name = frm.Text
+                    item.Tag = frm
+                    AddHandler item.Click, AddressOf OpenedFormsItem_Click
+                End If
+            Next
+            BackupProcessToolStripMenuItem.Enabled = Not IsNothing(startBackup)
+        Catch ex As Exception
+        End Try
+    End Sub
+    Private Sub OpenedFormsItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+        Dim frm As Form = DirectCast(DirectCast(sender, ToolStripItem).Tag, Form)
+        frm.Show()
+        frm.WindowState = FormWindowState.Normal
+        frm.BringToFront()
+    End Sub
+
+    '#########################################################################################################################
+    'timers and help menu
+    Private Sub TimerDelLogFiles_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TimerDelLogFiles.Tick
+        AutoDeleteLogFiles()
+    End Sub
+    Private Sub TimerRegisterAlert_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TimerRegisterAlert.Tick
+        ' The not registered notice flashes while the program is not registered.
+        If Not bShowRegisterAlert Then Exit Sub
+        If ToolStripTxtNotRegistered.ForeColor = Color.Red Then
+            ToolStripTxtNotRegistered.ForeColor = Color.White
+        Else
+            ToolStripTxtNotRegistered.ForeColor = Color.Red
+        End If
+    End Sub
+    Private Sub TimerReloadTasks_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TimerReloadTasks.Tick
+        ' Next Run and Status are refreshed only while no backup runs.
+        If Not IsBackupRunning AndAlso RunningTasks.Count = 0 Then ReloadTasksListView()
+    End Sub
+    Private Sub HelpToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpToolStripMenuItem1.Click
+        HelpToolStripMenuItem1.ShowDropDown()
     End Sub
 
 End Class

@@ -94,6 +94,10 @@ Partial Public Class Form1
     ''' whenever SHGFI_SMALLICON is left out.
     ''' </summary>
     Private Const SHGFI_LARGEICON As Integer = &H0
+    Private Enum SHGFI As Integer
+        Icon = SHGFI_ICON
+        SmallIcon = SHGFI_SMALLICON
+    End Enum
     ''' <summary>
     ''' Matches the Win32 MAX_PATH of 260 characters, which includes the terminating null and is the
     ''' length of fixed path buffers in shell structures.

@@ -355,6 +355,7 @@ Public Sub OpenTaskList(Optional ByVal selectedFile As String = "")
                 sr.Dispose()
                 sr = Nothing
                 Call Add2Recent(True, selectedFile)
+                sSAVE_PATH = selectedFile
             End If
             Exit Sub
         End If
@@ -381,6 +382,7 @@ Public Sub OpenTaskList(Optional ByVal selectedFile As String = "")
                 sr.Dispose()
                 sr = Nothing
                 Call Add2Recent(True, selectedFile)
+                sSAVE_PATH = selectedFile
             Next
         End If
     Catch ex As Exception

@@ -424,6 +424,74 @@ Partial Module Module1
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Reads back the KEY=value lines that WriteSettings writes. The main window's size and task
+    ''' list columns go to Form1; the task paths of TASKS= are returned for reopening.
+    ''' </summary>
+    Public Function ReadSettings() As String
+        Dim sTasks As String = ""
+        If Not File.Exists(SETTINGS_FILE) Then Return sTasks
+
+        ' A line that does not convert is skipped, as WriteSettings skips what it cannot write.
+        On Error Resume Next
+        For Each sLine As String In CopyFileData(SETTINGS_FILE)
+            Dim iPos As Integer = InStr(sLine, "=")
+            If iPos <= 0 Then Continue For
+            Dim sVal As String = Mid(sLine, iPos + 1)
+            Select Case Mid(sLine, 1, iPos - 1)
+                Case "FORM_WIDTH" : Form1.Width = CInt(sVal)
+                Case "FORM_HEIGHT" : Form1.Height = CInt(sVal)
+                Case "FORM_TOP" : Form1.Top = CInt(sVal)
+                Case "FORM_LEFT" : Form1.Left = CInt(sVal)
+                Case "COL_TASK_NUM" : Form1.lvTasks.Columns(0).Width = CInt(sVal)
+                Case "COL_TASKNAMES" : Form1.lvTasks.Columns(1).Width = CInt(sVal)
+                Case "COL_SCHEDULED" : Form1.lvTasks.Columns(2).Width = CInt(sVal)
+                Case "COL_ENABLED" : Form1.lvTasks.Columns(3).Width = CInt(sVal)
+                Case "COL_OUTPUT_DIR" : Form1.lvTasks.Columns(4).Width = CInt(sVal)
+                Case "COL_STATUS" : Form1.lvTasks.Columns(5).Width = CInt(sVal)
+                Case "COL_LAST_RUN_TIME" : Form1.lvTasks.Columns(6).Width = CInt(sVal)
+                Case "COL_END_TIME" : Form1.lvTasks.Columns(7).Width = CInt(sVal)
+                Case "COL_RESULT" : Form1.lvTasks.Columns(8).Width = CInt(sVal)
+                Case "COL_NEXT_RUN" : Form1.lvTasks.Columns(9).Width = CInt(sVal)
+                Case "COL_WATCH_DIR" : COL_WATCH_DIR = CInt(sVal)
+                Case "COL_WATCH_NAME" : COL_WATCH_NAME = CInt(sVal)
+                Case "COL_WATCH_TYPE" : COL_WATCH_TYPE = CInt(sVal)
+                Case "COL_WATCH_ACTION" : COL_WATCH_ACTION = CInt(sVal)
+                Case "COL_WATCH_SIZE" : COL_WATCH_SIZE = CInt(sVal)
+                Case "COL_WATCH_DATE" : COL_WATCH_DATE = CInt(sVal)
+                Case "FORM_EXPLORER_WIDTH" : FORM_EXPLORER_WIDTH = CInt(sVal)
+                Case "FORM_EXPLORER_HEIGHT" : FORM_EXPLORER_HEIGHT = CInt(sVal)
+                Case "FORM_EXPLORER_TOP" : FORM_EXPLORER_TOP = CInt(sVal)
+                Case "FORM_EXPLORER_LEFT" : FORM_EXPLORER_LEFT = CInt(sVal)
+                Case "EXPLORER_COL_NAME" : EXPLORER_COL_NAME = CInt(sVal)
+                Case "EXPLORER_COL_SIZE" : EXPLORER_COL_SIZE = CInt(sVal)
+                Case "EXPLORER_COL_EXTENSION" : EXPLORER_COL_EXTENSION = CInt(sVal)
+                Case "EXPLORER_COL_DATE_MODIFIED" : EXPLORER_COL_DATE_MODIFIED = CInt(sVal)
+                Case "LOG_INFO_WIDTH" : LOG_INFO_WIDTH = CInt(sVal)
+                Case "LOG_INFO_HEIGHT" : LOG_INFO_HEIGHT = CInt(sVal)
+                Case "RESTORE_WIDTH" : RESTORE_WIDTH = CInt(sVal)
+                Case "RESTORE_HEIGHT" : RESTORE_HEIGHT = CInt(sVal)
+                Case "RESTORE_LOG_PATH" : RestoreLogPath = sVal
+                Case "BACKUP_PROCESS_WIDTH" : BACKUP_PROCESS_WIDTH = CInt(sVal)
+                Case "BACKUP_PROCESS_HEIGHT" : BACKUP_PROCESS_HEIGHT = CInt(sVal)
+                Case "HISTORY_WIDTH" : HISTORY_WIDTH = CInt(sVal)
+                Case "HISTORY_HEIGHT" : HISTORY_HEIGHT = CInt(sVal)
+                Case "RECENT_LISTS_MAX" : RecentListsMax = CInt(sVal)
+                Case "RECENT_TASKS_MAX" : RecentTasksMax = CInt(sVal)
+                Case "SEND_ERROR_REPORT" : SendErrorReport = CBool(sVal)
+                Case "WARN_BEFORE_SENDING_ERROR" : WarnBeforeSendingError = CBool(sVal)
+                Case "SEND_ERROR_2_EMAIL" : SendError2Email = CBool(sVal)
+                Case "SEND_ERROR_2_EMAIL_ADDRESSES" : SendError2EmailAddresses = sVal
+                Case "LANGUAGES" : sLanguages = sVal
+                Case "SELECTED_LANG_CODE" : sSelectedLangCode = sVal
+                Case "TASKS" : sTasks = sVal
+                Case "STARTUP_ITEMS" : sSTARTUP_ITEMS = sVal
+                Case "RUN_APP_AT_SYSTEM_STARTUP" : bRUN_APP_AT_SYSTEM_STARTUP = CBool(sVal)
+            End Select
+        Next
+        Return sTasks
+    End Function
+
     Public Sub WriteSettings()
 
         ' Any failure moves silently to the next line. If the file cannot be opened, every
@@ -515,6 +583,30 @@ Partial Module Module1
         sw.Dispose()
         sw = Nothing
 
+    End Sub
+
+    ''' <summary>
+    ''' Writes the opened tasks as the task list file that OpenTaskList reads. Save reuses the last
+    ''' list opened or saved; Save As, or a first save, asks for the file.
+    ''' </summary>
+    Public Sub SaveTaskList(ByVal bSaveAs As Boolean)
+        Try
+            If Form1.lvTasks.Items.Count = 0 Then Exit Sub
+            If bSaveAs Or Trim(sSAVE_PATH) = "" Then
+                Form1.SaveFileDialog1.FileName = ""
+                Form1.SaveFileDialog1.Filter = "ServerBackup Task List files (*.sbl)|*.sbl|All files (*.*)|*.*"
+                Form1.SaveFileDialog1.FilterIndex = 1
+                If Form1.SaveFileDialog1.ShowDialog <> DialogResult.OK Then Exit Sub
+                sSAVE_PATH = Form1.SaveFileDialog1.FileName
+            End If
+            Dim sw As StreamWriter = New StreamWriter(sSAVE_PATH, False, System.Text.Encoding.UTF8)
+            sw.WriteLine("TASK_FILENAMES=" & GetOpenedTaks())
+            sw.Close()
+            sw.Dispose()
+            sw = Nothing
+            Add2Recent(True, sSAVE_PATH)
+        Catch ex As Exception
+        End Try
     End Sub
 
     ''' <summary>

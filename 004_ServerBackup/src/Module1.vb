@@ -232,6 +232,10 @@ Partial Module Module1
     Dim objNotifyIcon As NotifyIcon
 
     Public Event StopLoadingWatchedData()
+    ''' <summary>
+    ''' Every AutoWatch stops its file system watchers on this event.
+    ''' </summary>
+    Public Event StopWatching()
 
     Private Declare Ansi Function InternetCheckConnection Lib "wininet.dll" Alias "InternetCheckConnectionA" (ByVal lpszUrl As String, ByVal dwFlags As Long, ByVal dwReserved As Long) As Boolean
 
@@ -474,6 +478,379 @@ Partial Module Module1
     End Property
 
 
+    Public Property COL_WATCH_DIR() As Integer
+        Get
+            Return iCOL_WATCH_DIR
+        End Get
+        Set(ByVal value As Integer)
+            iCOL_WATCH_DIR = value
+        End Set
+    End Property
+
+    Public Property COL_WATCH_NAME() As Integer
+        Get
+            Return iCOL_WATCH_NAME
+        End Get
+        Set(ByVal value As Integer)
+            iCOL_WATCH_NAME = value
+        End Set
+    End Property
+
+    Public Property COL_WATCH_TYPE() As Integer
+        Get
+            Return iCOL_WATCH_TYPE
+        End Get
+        Set(ByVal value As Integer)
+            iCOL_WATCH_TYPE = value
+        End Set
+    End Property
+
+    Public Property COL_WATCH_ACTION() As Integer
+        Get
+            Return iCOL_WATCH_ACTION
+        End Get
+        Set(ByVal value As Integer)
+            iCOL_WATCH_ACTION = value
+        End Set
+    End Property
+
+    Public Property COL_WATCH_SIZE() As Integer
+        Get
+            Return iCOL_WATCH_SIZE
+        End Get
+        Set(ByVal value As Integer)
+            iCOL_WATCH_SIZE = value
+        End Set
+    End Property
+
+    Public Property COL_WATCH_DATE() As Integer
+        Get
+            Return iCOL_WATCH_DATE
+        End Get
+        Set(ByVal value As Integer)
+            iCOL_WATCH_DATE = value
+        End Set
+    End Property
+
+    Public Property FORM_EXPLORER_WIDTH() As Integer
+        Get
+            Return iFORM_EXPLORER_WIDTH
+        End Get
+        Set(ByVal value As Integer)
+            iFORM_EXPLORER_WIDTH = value
+        End Set
+    End Property
+
+    Public Property FORM_EXPLORER_HEIGHT() As Integer
+        Get
+            Return iFORM_EXPLORER_HEIGHT
+        End Get
+        Set(ByVal value As Integer)
+            iFORM_EXPLORER_HEIGHT = value
+        End Set
+    End Property
+
+    Public Property FORM_EXPLORER_TOP() As Integer
+        Get
+            Return iFORM_EXPLORER_TOP
+        End Get
+        Set(ByVal value As Integer)
+            iFORM_EXPLORER_TOP = value
+        End Set
+    End Property
+
+    Public Property FORM_EXPLORER_LEFT() As Integer
+        Get
+            Return iFORM_EXPLORER_LEFT
+        End Get
+        Set(ByVal value As Integer)
+            iFORM_EXPLORER_LEFT = value
+        End Set
+    End Property
+
+    Public Property EXPLORER_COL_NAME() As Integer
+        Get
+            Return iEXPLORER_COL_NAME
+        End Get
+        Set(ByVal value As Integer)
+            iEXPLORER_COL_NAME = value
+        End Set
+    End Property
+
+    Public Property EXPLORER_COL_SIZE() As Integer
+        Get
+            Return iEXPLORER_COL_SIZE
+        End Get
+        Set(ByVal value As Integer)
+            iEXPLORER_COL_SIZE = value
+        End Set
+    End Property
+
+    Public Property EXPLORER_COL_EXTENSION() As Integer
+        Get
+            Return iEXPLORER_COL_EXTENSION
+        End Get
+        Set(ByVal value As Integer)
+            iEXPLORER_COL_EXTENSION = value
+        End Set
+    End Property
+
+    Public Property EXPLORER_COL_DATE_MODIFIED() As Integer
+        Get
+            Return iEXPLORER_COL_DATE_MODIFIED
+        End Get
+        Set(ByVal value As Integer)
+            iEXPLORER_COL_DATE_MODIFIED = value
+        End Set
+    End Property
+
+    Public Property AddedItems() As ArrayList
+        Get
+            Return arAddedItems
+        End Get
+        Set(ByVal value As ArrayList)
+            arAddedItems = value
+        End Set
+    End Property
+
+    Public Property RunningTasks() As ArrayList
+        Get
+            Return arrayRunningTasks
+        End Get
+        Set(ByVal value As ArrayList)
+            arrayRunningTasks = value
+        End Set
+    End Property
+
+    Public Property IsBackupRunning() As Boolean
+        Get
+            Return bIsBackupRunning
+        End Get
+        Set(ByVal value As Boolean)
+            bIsBackupRunning = value
+        End Set
+    End Property
+
+    Public Property RUNNING_TASK_LIST_INDEX() As Integer
+        Get
+            Return iRUNNING_TASK_LIST_INDEX
+        End Get
+        Set(ByVal value As Integer)
+            iRUNNING_TASK_LIST_INDEX = value
+        End Set
+    End Property
+
+    Public Property RUN_ADDED_TASKS_CLICKED() As Boolean
+        Get
+            Return bRUN_ADDED_TASKS_CLICKED
+        End Get
+        Set(ByVal value As Boolean)
+            bRUN_ADDED_TASKS_CLICKED = value
+        End Set
+    End Property
+
+    Public Property ThreadNum() As Integer
+        Get
+            Return iThreadNum
+        End Get
+        Set(ByVal value As Integer)
+            iThreadNum = value
+        End Set
+    End Property
+
+    Public Property Retry() As Boolean
+        Get
+            Return bRetry
+        End Get
+        Set(ByVal value As Boolean)
+            bRetry = value
+        End Set
+    End Property
+
+    Public Property RetryEvery() As String
+        Get
+            Return sRetryEvery
+        End Get
+        Set(ByVal value As String)
+            sRetryEvery = value
+        End Set
+    End Property
+
+    Public Property SELECTED_TASK_FILE() As String
+        Get
+            Return sSELECTED_TASK_FILE
+        End Get
+        Set(ByVal value As String)
+            sSELECTED_TASK_FILE = value
+        End Set
+    End Property
+
+    Public Property SELECTED_TASK_INDEX() As Integer
+        Get
+            Return iSELECTED_TASK_INDEX
+        End Get
+        Set(ByVal value As Integer)
+            iSELECTED_TASK_INDEX = value
+        End Set
+    End Property
+
+    Public Property TASK_NAME() As String
+        Get
+            Return sTASK_NAME
+        End Get
+        Set(ByVal value As String)
+            sTASK_NAME = value
+        End Set
+    End Property
+
+    Public Property EDITING_TASK() As Boolean
+        Get
+            Return bEDITING_TASK
+        End Get
+        Set(ByVal value As Boolean)
+            bEDITING_TASK = value
+        End Set
+    End Property
+
+    Public Property EditTaskModified() As Boolean
+        Get
+            Return bEditTaskModified
+        End Get
+        Set(ByVal value As Boolean)
+            bEditTaskModified = value
+        End Set
+    End Property
+
+    Public Property ExitAppClicked() As Boolean
+        Get
+            Return bExitAppClicked
+        End Get
+        Set(ByVal value As Boolean)
+            bExitAppClicked = value
+        End Set
+    End Property
+
+    Public Property IsAppRegistered() As Boolean
+        Get
+            Return bIsAppRegistered
+        End Get
+        Set(ByVal value As Boolean)
+            bIsAppRegistered = value
+        End Set
+    End Property
+
+    Public Property NotifyIconObject() As NotifyIcon
+        Get
+            Return objNotifyIcon
+        End Get
+        Set(ByVal value As NotifyIcon)
+            objNotifyIcon = value
+        End Set
+    End Property
+
+    Public Property SETTINGS_FILE() As String
+        Get
+            Return sSETTINGS_FILE
+        End Get
+        Set(ByVal value As String)
+            sSETTINGS_FILE = value
+        End Set
+    End Property
+
+    Public Property RecentLists() As String
+        Get
+            Return sRecentLists
+        End Get
+        Set(ByVal value As String)
+            sRecentLists = value
+        End Set
+    End Property
+
+    Public Property RecentTasks() As String
+        Get
+            Return sRecentTasks
+        End Get
+        Set(ByVal value As String)
+            sRecentTasks = value
+        End Set
+    End Property
+
+    Public Property LastBackupDate() As String
+        Get
+            Return sLastBackupDate
+        End Get
+        Set(ByVal value As String)
+            sLastBackupDate = value
+        End Set
+    End Property
+
+    Public Property BackupFileNames() As String
+        Get
+            Return sBackupFileNames
+        End Get
+        Set(ByVal value As String)
+            sBackupFileNames = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Created on first read, like the folders below.
+    ''' </summary>
+    Public Property ArrayAutoWatch() As ArrayList
+        Get
+            If IsNothing(arAutoWatch) Then arAutoWatch = New ArrayList
+            Return arAutoWatch
+        End Get
+        Set(ByVal value As ArrayList)
+            arAutoWatch = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Change monitor XML files, one per task GUID. Created on read when missing, as SaveLogsDir.
+    ''' </summary>
+    Public ReadOnly Property XMLDirPath() As String
+        Get
+            Dim sDir As String = My.Computer.FileSystem.SpecialDirectories.MyDocuments + "\ServerBackup\XMLData"
+            If Not Directory.Exists(sDir) Then
+                Directory.CreateDirectory(sDir)
+            End If
+            Return sDir
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' .dat records of the backed up files, one per task GUID. Created on read when missing.
+    ''' </summary>
+    Public ReadOnly Property DATFilesPaths() As String
+        Get
+            Dim sDir As String = My.Computer.FileSystem.SpecialDirectories.MyDocuments + "\ServerBackup\DATFiles"
+            If Not Directory.Exists(sDir) Then
+                Directory.CreateDirectory(sDir)
+            End If
+            Return sDir
+        End Get
+    End Property
+
+    Public ReadOnly Property BAT_FILE() As String
+        Get
+            Return Application.StartupPath & "\startup.bat"
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Value name of this program under the HKCU Run key.
+    ''' </summary>
+    Public ReadOnly Property REG_ASSEMBLY_NAME() As String
+        Get
+            Return My.Application.Info.AssemblyName
+        End Get
+    End Property
+
+    Public Delegate Sub SetControlValueCallback(ByVal oControl As Control, ByVal propName As String, ByVal propValue As Object)
+    Public Delegate Function GetControlValueCallback(ByVal oControl As Control, ByVal propName As String) As Object
+    Public Delegate Function GetListViewItemValueCallback(ByVal oControl As Control, ByVal iItem As Integer, ByVal iSubItem As Integer) As String
+
     ''' <summary>
     ''' Ten opacity steps 15 ms apart take about 150 ms, and the calling thread is blocked for that
     ''' time.
@@ -580,6 +957,67 @@ Partial Module Module1
             WriteSettings()
             My.Computer.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run", True).SetValue(REG_ASSEMBLY_NAME, sRunValue, RegistryValueKind.String)
         End If
+    End Sub
+
+    ''' <summary>
+    ''' True (with a warning) when the path lies on a CD-ROM drive, where nothing can be saved.
+    ''' </summary>
+    Public Function IsSet2Save2CDRomDrive(ByVal sPath As String) As Boolean
+        Try
+            If GetDriveType(Path.GetPathRoot(sPath)) = DriveType.CDRom Then
+                MsgBox("Cannot save to a CD-ROM drive!", MsgBoxStyle.Exclamation, PROGRAM_NAME)
+                Return True
+            End If
+        Catch ex As Exception
+        End Try
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' Runs the task of the list row iIndex in the backup process window, opening the window
+    ''' when it is not open yet. A task already running is not started again.
+    ''' </summary>
+    Public Sub RunBackupTask(ByVal iIndex As Integer)
+        Try
+            Dim sGuid As String = Form1.lvTasks.Items(iIndex).SubItems(COL_GUID_NUM).Text
+            If RunningTasks.Contains(sGuid) = True Then Exit Sub
+
+            RUN_ADDED_TASKS_CLICKED = False
+            RUNNING_TASK_LIST_INDEX = iIndex
+            If IsNothing(startBackup) Then
+                startBackup = New backupexecution
+                startBackup.Width = BACKUP_PROCESS_WIDTH
+                startBackup.Height = BACKUP_PROCESS_HEIGHT
+                startBackup.Show()
+            Else
+                startBackup.StartNewBackupProcess(iIndex)
+            End If
+            Form1.BackupProcessToolStripMenuItem.Enabled = True
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Shows in the backup process window how many tasks it holds and how many have ended.
+    ''' </summary>
+    Public Sub SetBackupExecutionStatusBarInfo()
+        Try
+            If IsNothing(startBackup) Then Exit Sub
+            Dim iTotal As Integer = 0
+            Dim iFinished As Integer = 0
+            For Each ctrl As Control In startBackup.Panel1.Controls
+                If TypeOf ctrl Is BackupProcessControl Then
+                    iTotal += 1
+                    If DirectCast(ctrl, BackupProcessControl).BACKUP_STATE = BackupProcessControl.CURRENT_BACKUP_STATE.ENDED Then iFinished += 1
+                End If
+            Next
+            startBackup.ToolStripStatusLabelBackupsInfo.Text = "     Total Tasks : " & iTotal & " , Finished : " & iFinished
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Public Sub RaiseEventStopWatching()
+        RaiseEvent StopWatching()
     End Sub
 
 End Module

@@ -337,7 +337,7 @@ Partial Public Class restore
             strImageName = ""
             ' Directories, items ending in "/" and FTP items not reported as files all share the
             ' generic icon.
-            If Directory.Exists(sItem) Or sItem.EndsWith("/") Or Not FTPIsFile(sItem) Then
+            If IO.Directory.Exists(sItem) Or sItem.EndsWith("/") Or Not FTPIsFile(sItem) Then
                 icoIcon = System.Drawing.Icon.ExtractAssociatedIcon(My.Application.Info.DirectoryPath & "\images\Generic-Green.ico")
                 strImageName = "Generic-Green.ico"
             ElseIf InStr(sItem.ToUpper, ".SBF", vbBinaryCompare) > 0 Then

@@ -78,6 +78,10 @@ Partial Public Class restore
     ''' </summary>
     Private Const SHGFI_ICON As Integer = &H100
     Private Const SHGFI_SMALLICON As Integer = &H1 'small icon 
+    Private Enum SHGFI_Flags As Integer
+        SHGFI_ICON = &H100
+        SHGFI_SMALLICON = &H1
+    End Enum
     Private Const SHGFI_LARGEICON As Integer = &H0 'Large icon 
     ''' <summary>
     ''' This is the classic Windows path limit in characters, counting the terminating null.
