@@ -53,3 +53,7 @@ Public NotInheritable Class UiThread
     End Function
 
 End Class
+
+<CollectionDefinition("UI", DisableParallelization:=True)>
+Public Class UiCollection
+End Class
