@@ -107,7 +107,7 @@ Partial Public Class Explorer1
 
 #Region "Methods - local"
 
-    Private Sub Explorer1_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Explorer1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Me.Cursor = Cursors.WaitCursor
 
@@ -207,6 +207,20 @@ Partial Public Class Explorer1
 
         Me.Cursor = Cursors.Default
 
+    End Sub
+
+    ''' <summary>
+    ''' Holds the window at 800x600 at least and fits the tree and the lists into their splitter
+    ''' panels.
+    ''' </summary>
+    Private Sub FormResize()
+        Try
+            If Me.Width < 800 Then Me.Width = 800
+            If Me.Height < 600 Then Me.Height = 600
+            SplitContainer_SplitterMoved(SplitContainer, Nothing)
+            SplitContainerListView_SplitterMoved(SplitContainerListView, Nothing)
+        Catch ex As Exception
+        End Try
     End Sub
 
     ''' <summary>

@@ -29,6 +29,19 @@ Partial Public Class Explorer1
 
     Private sFirstBackupFile As String
 
+    Private bAsk4Save As Boolean
+    Private bBeforeExpand As Boolean
+    Private bStartChecking As Boolean
+    Private sSelectedTreeNode As String = ""
+    Private bIsSearchingNodes As Boolean
+    Private iFoundNode As Integer
+    Private trdShowFilesMethodPathName As String
+    Private trdShowFilesMethodCSI As ExpTreeLib.CShItem
+
+    Private Sub btnSaveBrowse_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSaveBrowse.Click
+        SaveTo(txtBackupTo, "Select Destination Path for Backup Files")
+    End Sub
+
     Private Sub btnSaveBrowse_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnSaveBrowse.MouseDown
         ' The button images are loaded from the images folder beside the executable on every mouse
         ' event. A missing file makes Image.FromFile throw.
@@ -456,12 +469,51 @@ Partial Public Class Explorer1
     End Function
 
 
-    Private Sub AddTaskToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddTask2TaskListToolStripMenuItem.Click
+    Private Sub AddTaskToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddTask2TaskListToolStripMenuItem.Click, ToolStripButtonAddTask2TaskList.Click
         AddTask2TaskList()
     End Sub
 
-    Private Sub CloseToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CloseToolStripMenuItem.Click
+    Private Sub CloseToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CloseToolStripMenuItem.Click, ToolStripButton3.Click
         CheckChanges()
+    End Sub
+
+    ''' <summary>
+    ''' A task with changes or with no file yet is saved first. Nothing is added while it stays
+    ''' unsaved.
+    ''' </summary>
+    Private Sub AddTask2TaskList()
+        Try
+            If bModified Or Not File.Exists(SELECTED_TASK_FILE) Then SaveTask()
+            If bModified Or Not File.Exists(SELECTED_TASK_FILE) Then Exit Sub
+            AddExistingTask(SELECTED_TASK_FILE)
+            EditTaskModified = True
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Offers to save changes, keeps the window's size and place for the next opening, then
+    ''' closes. Cancel keeps the window open.
+    ''' </summary>
+    Private Sub CheckChanges()
+        Try
+            If bModified Or bAsk4Save Then
+                Dim myUIResult As Integer = MsgBox("You have made changes, you must save the file to affect new changes, save now?", MsgBoxStyle.YesNoCancel, "ServerBackup")
+                If myUIResult = MsgBoxResult.Yes Then
+                    SaveTask()
+                    ' A save that did not happen keeps the window open.
+                    If bModified Then Exit Sub
+                ElseIf myUIResult = MsgBoxResult.Cancel Then
+                    Exit Sub
+                End If
+            End If
+            FORM_EXPLORER_WIDTH = Me.Width
+            FORM_EXPLORER_HEIGHT = Me.Height
+            FORM_EXPLORER_TOP = Me.Top
+            FORM_EXPLORER_LEFT = Me.Left
+            Me.Close()
+        Catch ex As Exception
+        End Try
     End Sub
 
     Private Sub SplitContainer_SplitterMoved(ByVal sender As System.Object, ByVal e As System.Windows.Forms.SplitterEventArgs) Handles SplitContainer.SplitterMoved

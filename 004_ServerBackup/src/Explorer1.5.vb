@@ -407,6 +407,110 @@ Partial Public Class Explorer1
     End Sub
 
     ''' <summary>
+    ''' Lists the files of the selected folder (trdShowFilesMethodPathName) in the ListView. The
+    ''' folder is read on a background thread; the ListView is filled on its own thread.
+    ''' </summary>
+    Private Sub ThreadListViewShowFiles()
+        Dim trd As New Thread(AddressOf ShowFilesMethod)
+        trd.IsBackground = True
+        trd.Start()
+    End Sub
+
+    Private Sub ShowFilesMethod()
+        Dim sPath As String = trdShowFilesMethodPathName
+        Dim arItems As New ArrayList
+        Try
+            If Directory.Exists(sPath) Then
+                For Each f As FileInfo In New DirectoryInfo(sPath).GetFiles()
+                    Dim lvi As New ListViewItem(f.Name)
+                    If f.Length > 1024 Then
+                        lvi.SubItems.Add(Format(f.Length / 1024, "#,### KB"))
+                    Else
+                        lvi.SubItems.Add(Format(f.Length, "##0 Bytes"))
+                    End If
+                    lvi.SubItems.Add(f.Extension)
+                    lvi.SubItems.Add(f.LastWriteTime)
+                    lvi.Tag = f.FullName
+                    arItems.Add(lvi)
+                Next
+            End If
+            ListView.Invoke(New Action(Of String, ArrayList)(AddressOf ListViewShowFiles), New Object() {sPath, arItems})
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' A list read for a folder that is no longer the selected one is dropped. Icons are kept in
+    ''' ImageListSmall once per extension.
+    ''' </summary>
+    Private Sub ListViewShowFiles(ByVal sPath As String, ByVal arItems As ArrayList)
+        If sPath <> trdShowFilesMethodPathName Then Exit Sub
+        ListView.BeginUpdate()
+        ListView.Items.Clear()
+        For Each lvi As ListViewItem In arItems
+            Try
+                Dim sKey As String = "*" & lvi.SubItems(2).Text
+                If Not ImageListSmall.Images.ContainsKey(sKey) Then ImageListSmall.Images.Add(sKey, System.Drawing.Icon.ExtractAssociatedIcon(lvi.Tag))
+                lvi.ImageKey = sKey
+            Catch ex As Exception
+            End Try
+            ListView.Items.Add(lvi)
+        Next
+        ListView.EndUpdate()
+    End Sub
+
+    Private Sub ListView_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListView.SelectedIndexChanged
+        Try
+            For Each i As ListViewItem In ListView.SelectedItems
+                Dim f As New FileInfo(i.Tag)
+                StatusStrip.Items(1).Text = f.Name
+                StatusStrip.Items(2).Text = " Size : " & Format(f.Length, "#,##0 Bytes") & "    Modified : " & f.LastWriteTime.ToString & "    " & f.Attributes.ToString
+                Exit For
+            Next
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Enter and a left double click open the first selected file with its associated program.
+    ''' </summary>
+    Private Sub ListView_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ListView.KeyUp
+        Try
+            If e.KeyCode = Keys.Enter Then
+                For Each i As ListViewItem In ListView.SelectedItems
+                    Process.Start(CStr(i.Tag))
+                    Exit Sub
+                Next
+            End If
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub ListView_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ListView.MouseDoubleClick
+        Try
+            If e.Button = Windows.Forms.MouseButtons.Left Then
+                For Each i As ListViewItem In ListView.SelectedItems
+                    Process.Start(CStr(i.Tag))
+                    Exit Sub
+                Next
+            End If
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub ListView_ColumnWidthChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnWidthChangedEventArgs) Handles ListView.ColumnWidthChanged
+        Try
+            ' Lets the widths set during loading stand.
+            If bFirstAppOpen Then Exit Sub
+            EXPLORER_COL_NAME = ListView.Columns(0).Width
+            EXPLORER_COL_SIZE = ListView.Columns(1).Width
+            EXPLORER_COL_EXTENSION = ListView.Columns(2).Width
+            EXPLORER_COL_DATE_MODIFIED = ListView.Columns(3).Width
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Ignored while the tree is cleared, searched, or changed by CheckUncheckSubNodes. Otherwise
     ''' it records the node in AddedItems, applies the node's state to its subtree, and then adjusts
     ''' ancestors from how many siblings are checked.

@@ -131,6 +131,25 @@ Partial Public Class Explorer1
     Private Sub EditToolStripMenuItem_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles EditToolStripMenuItem.MouseLeave
         EditToolStripMenuItem.ForeColor = Color.LightGray
     End Sub
+
+    Private Sub ToolBarToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolBarToolStripMenuItem.Click
+        ToolBarToolStripMenuItem.Checked = Not ToolBarToolStripMenuItem.Checked
+        ToolStrip.Visible = ToolBarToolStripMenuItem.Checked
+    End Sub
+
+    Private Sub StatusBarToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles StatusBarToolStripMenuItem.Click
+        StatusBarToolStripMenuItem.Checked = Not StatusBarToolStripMenuItem.Checked
+        StatusStrip.Visible = StatusBarToolStripMenuItem.Checked
+    End Sub
+
+    ''' <summary>
+    ''' The menu item and the toolbar button show and hide the folder tree together.
+    ''' </summary>
+    Private Sub FoldersToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles FoldersToolStripMenuItem.Click, FoldersToolStripButton.Click
+        FoldersToolStripMenuItem.Checked = Not FoldersToolStripMenuItem.Checked
+        FoldersToolStripButton.Checked = FoldersToolStripMenuItem.Checked
+        SplitContainer.Panel1Collapsed = Not FoldersToolStripMenuItem.Checked
+    End Sub
 #End Region
 #Region "Task"
     Private Sub LabelTotalUpdate()
@@ -540,18 +559,18 @@ Partial Public Class Explorer1
 
     End Sub
 
-    Private Sub lvAddedData_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lvAddedData.ColumnClick
+    Private Sub lvAddedData_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lvAddedData.ColumnClick, ListView.ColumnClick
         Try
 
             ' An empty list is left alone, so neither the header text nor the stored sort column
             ' changes.
-            If (lvAddedData.Items.Count <= 0) Then
+            If (CType(sender, System.Windows.Forms.ListView).Items.Count <= 0) Then
                 Exit Sub
             End If
 
             ' Get the new sorting column.
             Dim new_sorting_column As ColumnHeader = _
-                lvAddedData.Columns(e.Column)
+                CType(sender, System.Windows.Forms.ListView).Columns(e.Column)
 
             ' Figure out the new sorting order.
             Dim sort_order As System.Windows.Forms.SortOrder
@@ -593,10 +612,10 @@ Partial Public Class Explorer1
             End If
 
             ' Create a comparer.
-            lvAddedData.ListViewItemSorter = New clsListviewSorter(e.Column, sort_order)
+            CType(sender, System.Windows.Forms.ListView).ListViewItemSorter = New clsListviewSorter(e.Column, sort_order)
 
             ' Sort.
-            lvAddedData.Sort()
+            CType(sender, System.Windows.Forms.ListView).Sort()
         Catch ex As Exception
 
         End Try
