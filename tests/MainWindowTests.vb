@@ -1,3 +1,4 @@
+Imports System.Drawing
 Imports System.Windows.Forms
 Imports ServerBackup
 
@@ -37,7 +38,7 @@ Public Class MainWindowTests
     ''' The program's main window, shown (its Load runs once per instance).
     ''' </summary>
     Friend Shared Function MainForm() As Form1
-        Dim frm As Form1 = My.MyProject.Forms.Form1
+        Dim frm As Form1 = ServerBackup.My.MyProject.Forms.Form1
         If Not frm.Visible Then frm.Show()
         Return frm
     End Function
@@ -196,12 +197,18 @@ Public Class MainWindowTests
         UiThread.Run(Sub()
                          MainForm()
                          For Each frm As Form In New Form() {New AboutBox1, New SplashScreen1, New _2StepBackupWizard, New dirinfo, New trialwarning,
-                                                            New FTPCopyLocal, New FTPFrom2, New backupexecution, New dates, New errorreport,
+                                                            New FTPCopyLocal, New FTPFrom2, New dates, New errorreport,
                                                             New ftpoptions, New historydate, New loginfo, New options, New register, New restore, New Explorer1}
                              frm.Show()
                              Assert.True(frm.Visible, frm.Name)
                              frm.Close()
                          Next
+                         ' The backup process window is opened as the program does, through startBackup.
+                         Module1.startBackup = New backupexecution
+                         Module1.startBackup.Show()
+                         Assert.True(Module1.startBackup.Visible)
+                         Module1.startBackup.Close()
+                         Assert.Null(Module1.startBackup)
                      End Sub)
     End Sub
 

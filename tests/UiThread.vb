@@ -8,6 +8,7 @@ Imports System.Windows.Forms
 Public NotInheritable Class UiThread
 
     Private Shared ctlInvoker As Control
+    Private Shared exThread As Exception
     Private Shared ReadOnly objLock As New Object
 
     Public Shared Sub Run(ByVal actTest As Action)
@@ -15,6 +16,8 @@ Public NotInheritable Class UiThread
             If ctlInvoker Is Nothing Then
                 Dim evReady As New ManualResetEvent(False)
                 Dim trd As New Thread(Sub()
+                                          ' An exception in an event handler fails the test instead of opening Mono's dialog.
+                                          AddHandler Application.ThreadException, Sub(sender, e) exThread = e.Exception
                                           ctlInvoker = New Control
                                           ctlInvoker.CreateControl()
                                           Dim h As IntPtr = ctlInvoker.Handle
@@ -28,6 +31,7 @@ Public NotInheritable Class UiThread
             End If
         End SyncLock
         Dim exError As Exception = Nothing
+        exThread = Nothing
         ctlInvoker.Invoke(New MethodInvoker(Sub()
                                                 Try
                                                     actTest()
@@ -35,6 +39,7 @@ Public NotInheritable Class UiThread
                                                     exError = ex
                                                 End Try
                                             End Sub))
+        If exError Is Nothing Then exError = exThread
         If exError IsNot Nothing Then Throw New Exception(exError.ToString, exError)
     End Sub
 

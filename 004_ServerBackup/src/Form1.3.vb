@@ -604,6 +604,7 @@ Partial Public Class Form1
             ' refers to the original when it is removed. For the top row the insert index is -1,
             ' which throws, and the order stays as it was.
             clonedItem = DirectCast(lvTasks.SelectedItems(0).Clone(), ListViewItem)
+            clonedItem.Selected = False
 
             ' Add the cloned item to one index above the original.
             lvTasks.Items.Insert(lvTasks.SelectedIndices(0) - 1, clonedItem)
@@ -637,6 +638,7 @@ Partial Public Class Form1
             ' The mirror of MoveUp: the clone goes in below the next row, then the original is
             ' removed.
             clonedItem = DirectCast(lvTasks.SelectedItems(0).Clone(), ListViewItem)
+            clonedItem.Selected = False
 
             ' Add the cloned item to one index below the original.
             lvTasks.Items.Insert(iListIndex + 2, clonedItem)
