@@ -9,4 +9,4 @@ OUT=tests/bin/Debug/net48
 # land in the test output folder; HOME is a fresh folder for documents and Mono's registry.
 cp "$NUGET_DIR"/xunit.runner.console/2.9.3/tools/net472/* "$OUT/"
 export HOME=$(mktemp -d)
-MONO_IOMAP=all xvfb-run -a mono "$OUT/xunit.console.exe" "$OUT/Tests.dll"
+MONO_IOMAP=all xvfb-run -a mono "$OUT/xunit.console.exe" "$OUT/Tests.dll" -noappdomain
