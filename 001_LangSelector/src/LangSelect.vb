@@ -53,7 +53,7 @@ Public Class LangSelect
         Return alLangList
     End Function
 
-    Private Sub ApplyFormLang()
+    Public Sub ApplyFormLang()
         Try
 
             Dim alLangList As ArrayList = GetLangItems()

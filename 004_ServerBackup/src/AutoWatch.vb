@@ -114,6 +114,7 @@ Public Class AutoWatch
 
             objListView.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {lvColHeader0, lvColHeader1, lvColHeader2, lvColHeader3, lvColHeader4, lvColHeader5})
             objListView.ContextMenuStrip = Form1.ContextMenuStripAutoWatch
+            AddHandler objListView.ColumnClick, AddressOf Form1.lvWatcher_ColumnClick
             objListView.Dock = System.Windows.Forms.DockStyle.Fill
             objListView.FullRowSelect = True
             objListView.GridLines = True

@@ -46,6 +46,8 @@ Partial Public Class Form1
                     lvTasks_DragDrop(lvTasks, Nothing)
                 End If
             End If
+            'the task list, task and archive files open with this program
+            AssociateServerBackupFiles()
         Catch ex As Exception
         End Try
     End Sub

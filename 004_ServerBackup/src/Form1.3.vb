@@ -364,6 +364,9 @@ Partial Public Class Form1
             objSchedules.Clear()
             lvTasks.Items.Clear()
             lvWatcher.Items.Clear()
+            For Each sGuid As String In ArrayAutoWatch
+                If SplitContainer1.Panel2.Controls.ContainsKey("lv" & sGuid) Then SplitContainer1.Panel2.Controls("lv" & sGuid).Dispose()
+            Next
             ArrayAutoWatch.Clear()
             TASK_NAME = ""
             ' Disabled so no tick runs against an empty list.

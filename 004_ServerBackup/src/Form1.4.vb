@@ -649,12 +649,21 @@ Partial Public Class Form1
         Catch ex As Exception
         End Try
     End Sub
+    ''' <summary>
+    ''' The change list in front in the lower panel: the selected task's lv<GUID> (ListWatch brings
+    ''' it forward) or lvWatcher.
+    ''' </summary>
+    Private ReadOnly Property lvWatcherShown() As ListView
+        Get
+            Return SplitContainer1.Panel2.Controls(0)
+        End Get
+    End Property
     Private Sub ClearToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClearToolStripMenuItem.Click
-        lvWatcher.Items.Clear()
+        lvWatcherShown.Items.Clear()
     End Sub
-    Private Sub lvWatcher_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lvWatcher.ColumnClick
+    Friend Sub lvWatcher_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lvWatcher.ColumnClick
         ' Get the new sorting column.
-        Dim new_sorting_column As ColumnHeader = lvWatcher.Columns(e.Column)
+        Dim new_sorting_column As ColumnHeader = lvWatcherShown.Columns(e.Column)
         ' Figure out the new sorting order.
         Dim sort_order As System.Windows.Forms.SortOrder
         If m_SortingColumn Is Nothing Then
@@ -692,10 +701,10 @@ Partial Public Class Form1
         End If
 
         ' Create a comparer.
-        lvWatcher.ListViewItemSorter = New clsListviewSorter(e.Column, sort_order)
+        lvWatcherShown.ListViewItemSorter = New clsListviewSorter(e.Column, sort_order)
 
         ' Sort.
-        lvWatcher.Sort()
+        lvWatcherShown.Sort()
     End Sub
 
     '#########################################################################################################################
@@ -727,7 +736,7 @@ Partial Public Class Form1
     Private Sub Export2File()
         Try
             ' With nothing to export, no dialog is shown.
-            If lvWatcher.Items.Count() <= 0 Then Exit Sub
+            If lvWatcherShown.Items.Count() <= 0 Then Exit Sub
             SaveFileDialogExport2File.Title = "Export To File"
             SaveFileDialogExport2File.Filter = "Txt files (*.txt)|*.txt|Rtf files (*.rtf)|*.rtf|Doc files (*.doc)|*.doc|Xls files (*.xls)|*.xls"
             'In the "Txt files (*.txt)|*.txt" string before the | is the text description that is shown in the Save As Type dropdown list,
@@ -765,7 +774,7 @@ Partial Public Class Form1
             sw = New StreamWriter(sFile, False, System.Text.Encoding.UTF8)
             Dim sLine As String
             sLine = ""
-            For Each lvw As ListViewItem In lvWatcher.Items
+            For Each lvw As ListViewItem In lvWatcherShown.Items
                 'Reset the sline value to reflect each item in the loop
                 sLine = (lvw.Index + 1) & "." & Trim(lvw.Text)
                 'Capture grid values

@@ -162,12 +162,14 @@ Partial Module Module1
             ' Scrolls the list so that the newest change is in view.
             lvItem.EnsureVisible()
 
+            ' The status bar tells of the selected task's list only.
+            If CStr(objList.Tag).ToUpper <> Trim(Form1.lvTasks.Items(iSelectedTask).SubItems(COL_GUID_NUM).Text).ToUpper Then Exit Sub
+
             ' Column 6 of the task row decides the suffix. When it is non-empty, the count is
             ' described as counted since the last backup.
             Dim sNumData As String = Trim(Form1.lvTasks.Items(iSelectedTask).SubItems(6).Text)
-            ' The passed iDataCount is replaced here. The status text always counts lvWatcher
-            ' rows, even when objList is another list.
-            iDataCount = Form1.lvWatcher.Items.Count
+            ' The passed iDataCount is replaced by the rows of the list.
+            iDataCount = objList.Items.Count
             If iDataCount = 1 Then
                 Form1.ToolStripStatusLabelCountItems.Text = "Data Monitoring : " & iDataCount & " change"
                 If sNumData <> "" Then

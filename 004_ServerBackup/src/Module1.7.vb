@@ -353,10 +353,10 @@ Partial Module Module1
                         Exit For
                     End If
                 End If
-                ' Both menus stop at iRecentTasksMax entries, and at 100 when either maximum is
-                ' above 100. Only the lines visited before the break are written back, so older
-                ' entries past the limit are dropped from the recent file.
-                If iCounter = iRecentTasksMax OrElse (iRecentListsMax > 100 Or iRecentTasksMax > 100) AndAlso iCounter >= 100 Then
+                ' Each menu stops at its own maximum, and at 100 when either maximum is above 100.
+                ' Only the lines visited before the break are written back, so older entries past
+                ' the limit are dropped from the recent file.
+                If iCounter = IIf(bTaskList, iRecentListsMax, iRecentTasksMax) OrElse (iRecentListsMax > 100 Or iRecentTasksMax > 100) AndAlso iCounter >= 100 Then
                     Exit For
                 End If
             Next

@@ -23,6 +23,17 @@ Public Class options
         chkWarnBeforeSendingError.Checked = WarnBeforeSendingError
         chkSendError2Email.Checked = SendError2Email
         txtSendError2Email.Text = SendError2EmailAddresses
+        ' The languages are the folders under Lang beside the exe, each with its <Form>.lng files.
+        Dim sLangPath As String = Application.StartupPath & "\Lang"
+        If Directory.Exists(sLangPath) Then
+            For Each sLangDir As String In Directory.GetDirectories(sLangPath)
+                cbLang.Items.Add(Path.GetFileName(sLangDir))
+            Next
+        End If
+        cbLang.SelectedItem = SelectedLangCode
+        GroupBox3.Visible = cbLang.Items.Count > 0
+        Dim objLang As New LangSelector.LangSelect(SelectedLangCode, sLangPath, Me)
+        objLang.ApplyFormLang()
         bFirstOpen = False
     End Sub
     Private Function CreateValidDir(sDir As String) As Boolean
@@ -57,7 +68,7 @@ Public Class options
             WarnBeforeSendingError = chkWarnBeforeSendingError.Checked
             SendError2Email = chkSendError2Email.Checked
             SendError2EmailAddresses = ""
-            SelectedLangCode = ""
+            SelectedLangCode = sCurrentLangCode
             ' Settings are written before DialogResult is set, so the caller sees OK only after a
             ' successful write.
             WriteSettings()
@@ -132,7 +143,7 @@ Public Class options
         Dim sAppPath As String = Application.StartupPath & "\" & My.Application.Info.AssemblyName & ".exe"
         ' A missing Run value reads as Nothing. Trim and the comparisons with "" below treat that
         ' as empty.
-        Dim sStartupString As String = CStr(My.Computer.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run", True).GetValue(REG_ASSEMBLY_NAME))
+        Dim sStartupString As String = CStr(My.Computer.Registry.CurrentUser.CreateSubKey("Software\Microsoft\Windows\CurrentVersion\Run").GetValue(REG_ASSEMBLY_NAME))
         Dim sStartupItems As String = """-runstartupitems"""
         Dim sSplittedStartupString() As String = Nothing
         If InStr(sStartupString, "-runstartupitems") > 0 Then
@@ -170,6 +181,6 @@ Public Class options
         If bFirstOpen Then Exit Sub
 
         sSelectedLang = cbLang.Text
-        SelectedLangCode = ""
+        sCurrentLangCode = sSelectedLang
     End Sub
 End Class

@@ -52,7 +52,6 @@ Public Class register
         Dim LkeyFile As String
         Dim encLKEY As String
         Dim decLkey As String
-        Dim sCpuId As String = GetProcessorID()
 
 
         Dim enc As New Security
@@ -79,6 +78,7 @@ Public Class register
                     rkey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(REG_KEY)
                 End If
                 ' Prefixing the processor ID binds the stored key to this machine.
+                Dim sCpuId As String = GetProcessorID()
                 encLKEY = enc.EncryptString(sCpuId & "-" & chkLKEY)
                 ' An empty name writes the key's default value.
                 rkey.SetValue("", encLKEY, Microsoft.Win32.RegistryValueKind.String)
