@@ -2,6 +2,12 @@
 # Builds every part and runs the tests under Mono (README: "Build and test").
 set -euo pipefail
 cd "$(dirname "$0")"
+# The program's fixed mail and web hosts point at this machine; a web server answers the
+# program's connection check and an SMTP server keeps the mail it gets in a maildir
+# (tests read it). A server already running keeps its port; the new one just exits.
+grep -q "www.google.com" /etc/hosts || echo "127.0.0.1 www.google.com smtpout.europe.secureserver.net" >> /etc/hosts
+(/usr/bin/python3 -m http.server 80 --bind 127.0.0.1 >/dev/null 2>&1 &)
+(/usr/bin/python3 -m aiosmtpd -n -l 127.0.0.1:25 -c aiosmtpd.handlers.Mailbox /tmp/sbmail >/dev/null 2>&1 &)
 dotnet build tests/Tests.vbproj
 NUGET_DIR=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')
 OUT=tests/bin/Debug/net48
