@@ -182,6 +182,7 @@ Partial Public Class Explorer1
         AddedItems.Clear()
 
         Dim sTaskData As String = ""
+        If bIsNewTask Then SELECTED_TASK_FILE = ""
         ' With an empty path no file is read and the task data stays an empty string.
         If SELECTED_TASK_FILE <> "" Then
             sTaskData = ReadTaskFile(SELECTED_TASK_FILE)

@@ -364,6 +364,7 @@ Partial Public Class Explorer1
 
             If SaveFile(SELECTED_TASK_FILE) = True Then
                 bModified = False
+                EditTaskModified = True
 
                 '#### 1.2.1
                 'update LOG_FILES_PATHS_KEEPER
@@ -587,6 +588,7 @@ Partial Public Class Explorer1
                 ' returned.
                 My.Forms.Form1.TimerRunBackup.Enabled = True
             End If
+            bFirstAppOpen = False
         Catch excep
         End Try
     End Sub

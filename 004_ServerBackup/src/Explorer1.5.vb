@@ -40,6 +40,8 @@ Partial Public Class Explorer1
                 ' "C:\Data\" gives {"C:", "Data", ""}, and the empty last segment stops the search
                 ' at "Data".
                 result = Split(sItem, "\")
+                ' A Linux path ("/home/u/x") starts at the root drive node, named "/".
+                If sItem.StartsWith("/") Then result = Split(sItem, "/") : result(0) = "/"
                 Dim nNodes() = myComputerNode.Nodes.Find(result(0) & "\", True)
 
                 If Not IsNothing(myComputerNode.Tag) Then

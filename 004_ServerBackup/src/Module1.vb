@@ -910,7 +910,7 @@ Partial Module Module1
         Dim sArgs As String
         ' The current Run command is read first so the removal branch can strip just the switch
         ' from whatever command is stored. The key is opened writable.
-        Dim sRunValue As String = CStr(My.Computer.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run", True).GetValue(REG_ASSEMBLY_NAME))
+        Dim sRunValue As String = CStr(My.Computer.Registry.CurrentUser.CreateSubKey("Software\Microsoft\Windows\CurrentVersion\Run").GetValue(REG_ASSEMBLY_NAME))
         ' The switch is wrapped in double quotes, so the stored command looks like
         ' C:\Tools\App.exe "-runstartupitems". Removal searches for this exact quoted form.
         sArgs = """" & RUN_STARTUP_ITEMS & """"

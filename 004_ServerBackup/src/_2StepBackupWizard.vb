@@ -29,6 +29,7 @@ Public Class _2StepBackupWizard
     Private Sub _2StepBackupWizard_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Wait cursor covers the fade-in. iCurPanel starts at 1, so step 1 is shown first.
         Me.Cursor = Cursors.WaitCursor
+        AddedItems.Clear()
         Call FadeIn(Me)
         Call SelectPanel()
         Me.Cursor = Cursors.Default
