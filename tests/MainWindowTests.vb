@@ -19,18 +19,25 @@ Public Class MainWindowTests
     ''' <summary>
     ''' A task file as the task editor writes it, with the lines that the task list reads.
     ''' </summary>
-    Friend Shared Function MakeTaskFile(ByVal sDir As String, ByVal sTaskName As String, Optional ByVal sItems As String = "") As String
+    Friend Shared Function MakeTaskFile(ByVal sDir As String, ByVal sTaskName As String, Optional ByVal sItems As String = "", Optional ByVal arMore() As String = Nothing) As String
         Dim sFile As String = Path.Combine(sDir, sTaskName & ".sbt")
-        File.WriteAllLines(sFile, New String() {
+        Dim arLines As New Collections.Generic.List(Of String) From {
             "GUID=" & Guid.NewGuid.ToString,
             "TASK_NAME=" & sTaskName,
             "RUN_TASK_AT=",
             "BACKUP_TO=" & Path.Combine(sDir, "out"),
+            "LAST_RUN_TIME=", "END_TIME=", "RESULT=", "NEXT_RUN=",
             "TASK_ENABLED=Yes",
             "ENABLE_LOG_FILE=True",
             "SAVE_LOG_FILE2=" & Path.Combine(sDir, "logs"),
+            "AUTO_DEL_LOG_AFTER=(none)",
             "AUTOWATCH=False",
-            "SELECTED_TREE_ITEMS=" & sItems})
+            "LAST_BACKUP_FILE=", "LAST_BACKUP_TYPE=", "FIRST_BACKUP_FILE="}
+        ' Lines of the test's own (a key given twice keeps its last value); HISTORY stays last.
+        If arMore IsNot Nothing Then arLines.AddRange(arMore)
+        arLines.Add("SELECTED_TREE_ITEMS=" & sItems)
+        arLines.Add("HISTORY=")
+        File.WriteAllLines(sFile, arLines)
         Return sFile
     End Function
 

@@ -106,9 +106,9 @@ Partial Module Module1
     ''' <returns>STRING</returns>
     ''' <remarks></remarks>
     Public Function GetPathLastDirectoryName(ByVal sPath As String) As String
-        Dim arParts As String() = Split(sPath, "\")
-        ' The text after the last backslash is returned. "C:\Data\Logs" gives "Logs", "C:\Data\"
-        ' gives "", and a path with no backslash is returned whole.
+        Dim arParts As String() = Split(Replace(sPath, "/", "\"), "\")
+        ' The text after the last backslash or slash is returned. "C:\Data\Logs" gives "Logs",
+        ' "C:\Data\" gives "", and a path with neither is returned whole.
         Return arParts(arParts.Length - 1)
     End Function
 
@@ -238,6 +238,12 @@ Partial Module Module1
     ''' <remarks></remarks>
     Public Sub SetNotifyInfo(ByVal sTipText As String, ByVal sNotifyText As String)
         Try
+            ' A backup thread's call runs on the main window's thread, which owns the tray icon and
+            ' so also the balloon.
+            If Application.OpenForms.Count > 0 AndAlso Application.OpenForms(0).InvokeRequired Then
+                Application.OpenForms(0).Invoke(New Action(Of String, String)(AddressOf SetNotifyInfo), sTipText, sNotifyText)
+                Exit Sub
+            End If
             ' NotifyIcon.Text accepts at most 63 characters. The tip text is cut only when the
             ' notify text is long, and it must then be at least 63 characters long; otherwise the
             ' Catch skips the balloon.
