@@ -45,14 +45,14 @@ Partial Public Class Explorer1
     Private Sub btnSaveBrowse_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnSaveBrowse.MouseDown
         ' The button images are loaded from the images folder beside the executable on every mouse
         ' event. A missing file makes Image.FromFile throw.
-        If e.Button = Windows.Forms.MouseButtons.Left Then btnSaveBrowse.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousedown.bmp")
+        If e.Button = Windows.Forms.MouseButtons.Left Then btnSaveBrowse.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousedown.bmp")
     End Sub
     Private Sub btnSaveBrowse_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSaveBrowse.MouseHover
-        btnSaveBrowse.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousehover.bmp")
+        btnSaveBrowse.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousehover.bmp")
     End Sub
 
     Private Sub btnSaveBrowse_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSaveBrowse.MouseLeave
-        btnSaveBrowse.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnback.bmp")
+        btnSaveBrowse.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnback.bmp")
     End Sub
 
     Private Sub SaveTo(ByVal objCtrl As Control, ByVal sDescr As String)

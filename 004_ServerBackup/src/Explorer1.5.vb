@@ -594,7 +594,7 @@ Partial Public Class Explorer1
             ' left of the bounds covers the normal checkbox.
             e.Graphics.DrawString(e.Node.Text, treeFont, System.Drawing.Brushes.Black, CType(e.Bounds.Left - 2, Single), CType(e.Bounds.Top, Single))
             If Not IsAcceptedNode(e.Node) Then
-                Dim imgCheckBox As Image = Image.FromFile(My.Application.Info.DirectoryPath & "\images\disabledcheckbox.bmp")
+                Dim imgCheckBox As Image = Image.FromFile(My.Application.Info.DirectoryPath & "/images/disabledcheckbox.bmp")
                 e.Graphics.DrawImage(imgCheckBox, CType(e.Bounds.Left - 34, Integer), CType(e.Bounds.Top, Integer))
             End If
         Catch ex As Exception
@@ -697,16 +697,16 @@ Partial Public Class Explorer1
 
     Private Sub btnSaveLogFilePath_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnSaveLogFilePath.MouseDown
         If e.Button = System.Windows.Forms.MouseButtons.Left Then
-            btnSaveLogFilePath.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousedown.bmp")
+            btnSaveLogFilePath.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousedown.bmp")
         End If
     End Sub
 
     Private Sub btnSaveLogFilePath_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSaveLogFilePath.MouseHover
-        btnSaveLogFilePath.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousehover.bmp")
+        btnSaveLogFilePath.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousehover.bmp")
     End Sub
 
     Private Sub btnSaveLogFilePath_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSaveLogFilePath.MouseLeave
-        btnSaveLogFilePath.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnback.bmp")
+        btnSaveLogFilePath.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnback.bmp")
     End Sub
 
     Private Sub txtSaveLogFile_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtSaveLogFile.KeyDown
@@ -749,16 +749,16 @@ Partial Public Class Explorer1
 
     Private Sub btnFTPSetup_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnFTPSetup.MouseDown
         If e.Button = System.Windows.Forms.MouseButtons.Left Then
-            btnFTPSetup.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousedown.bmp")
+            btnFTPSetup.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousedown.bmp")
         End If
     End Sub
 
     Private Sub btnFTPSetup_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnFTPSetup.MouseHover
-        btnFTPSetup.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousehover.bmp")
+        btnFTPSetup.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousehover.bmp")
     End Sub
 
     Private Sub btnFTPSetup_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnFTPSetup.MouseLeave
-        btnFTPSetup.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnback.bmp")
+        btnFTPSetup.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnback.bmp")
     End Sub
 
     Private Sub cbCompressionExt_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbCompressionExt.SelectedIndexChanged

@@ -440,16 +440,16 @@ Partial Public Class Explorer1
         If e.Button = Windows.Forms.MouseButtons.Left Then
             ' The image is read from the images folder beside the executable on every such mouse
             ' event. Image.FromFile throws if the file is missing.
-            btnAddDate.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousedown.bmp")
+            btnAddDate.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousedown.bmp")
         End If
     End Sub
 
     Private Sub btnAddDate_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAddDate.MouseHover
-        btnAddDate.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousehover.bmp")
+        btnAddDate.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousehover.bmp")
     End Sub
 
     Private Sub btnAddDate_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAddDate.MouseLeave
-        btnAddDate.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnback.bmp")
+        btnAddDate.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnback.bmp")
     End Sub
 
     Private Sub btnRemoveDate_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRemoveDate.Click
@@ -464,7 +464,7 @@ Partial Public Class Explorer1
 
     Private Sub btnRemoveDate_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnRemoveDate.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Left Then
-            btnRemoveDate.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousedown.bmp")
+            btnRemoveDate.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousedown.bmp")
         End If
     End Sub
 
@@ -472,15 +472,15 @@ Partial Public Class Explorer1
     ''' Releasing the button restores the normal background.
     ''' </summary>
     Private Sub btnRemoveDate_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnRemoveDate.MouseUp
-        btnRemoveDate.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnback.bmp")
+        btnRemoveDate.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnback.bmp")
     End Sub
 
     Private Sub btnRemoveDate_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRemoveDate.MouseHover
-        btnRemoveDate.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousehover.bmp")
+        btnRemoveDate.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousehover.bmp")
     End Sub
 
     Private Sub btnRemoveDate_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRemoveDate.MouseLeave
-        btnRemoveDate.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnback.bmp")
+        btnRemoveDate.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnback.bmp")
     End Sub
 
 

@@ -69,14 +69,14 @@ Public Class _2StepBackupWizard
         If e.Button = Windows.Forms.MouseButtons.Left Then
             ' Button images are loaded from the images folder next to the executable on each mouse
             ' event. A missing file throws from the handler.
-            btnPrevious.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousedown.bmp")
+            btnPrevious.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousedown.bmp")
         End If
     End Sub
     Private Sub btnPrevious_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrevious.MouseHover
-        btnPrevious.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousehover.bmp")
+        btnPrevious.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousehover.bmp")
     End Sub
     Private Sub btnPrevious_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrevious.MouseLeave
-        btnPrevious.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnback.bmp")
+        btnPrevious.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnback.bmp")
     End Sub
 
     Private Sub btnNext_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnNext.Click
@@ -89,14 +89,14 @@ Public Class _2StepBackupWizard
     End Sub
     Private Sub btnNext_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnNext.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Left Then
-            btnNext.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousedown.bmp")
+            btnNext.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousedown.bmp")
         End If
     End Sub
     Private Sub btnNext_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnNext.MouseHover
-        btnNext.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousehover.bmp")
+        btnNext.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousehover.bmp")
     End Sub
     Private Sub btnNext_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnNext.MouseLeave
-        btnNext.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnback.bmp")
+        btnNext.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnback.bmp")
     End Sub
 
     ''' <summary>
@@ -144,14 +144,14 @@ Public Class _2StepBackupWizard
     End Sub
     Private Sub btnFinish_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnFinish.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Left Then
-            btnFinish.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousedown.bmp")
+            btnFinish.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousedown.bmp")
         End If
     End Sub
     Private Sub btnFinish_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFinish.MouseHover
-        btnFinish.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousehover.bmp")
+        btnFinish.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousehover.bmp")
     End Sub
     Private Sub btnFinish_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFinish.MouseLeave
-        btnFinish.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnback.bmp")
+        btnFinish.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnback.bmp")
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
@@ -164,14 +164,14 @@ Public Class _2StepBackupWizard
     End Sub
     Private Sub btnCancel_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnCancel.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Left Then
-            btnCancel.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousedown.bmp")
+            btnCancel.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousedown.bmp")
         End If
     End Sub
     Private Sub btnCancel_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.MouseHover
-        btnCancel.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousehover.bmp")
+        btnCancel.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousehover.bmp")
     End Sub
     Private Sub btnCancel_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.MouseLeave
-        btnCancel.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnback.bmp")
+        btnCancel.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnback.bmp")
     End Sub
 
     Private Sub RemoveTask()
@@ -223,7 +223,7 @@ Public Class _2StepBackupWizard
             e.Graphics.DrawString(e.Node.Text, nodeFont, Brushes.Black, e.Bounds.Left - 2, e.Bounds.Top)
 
             If IsAcceptedNode(e.Node) = False Then
-                Dim img As System.Drawing.Image = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "\images\disabledcheckbox.bmp")
+                Dim img As System.Drawing.Image = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "/images/disabledcheckbox.bmp")
                 e.Graphics.DrawImage(img, e.Bounds.Left - 34, e.Bounds.Top)
             End If
         Catch ex As Exception
@@ -409,14 +409,14 @@ Public Class _2StepBackupWizard
     End Sub
     Private Sub btnSaveBrowse_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnSaveBrowse.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Left Then
-            btnSaveBrowse.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousedown.bmp")
+            btnSaveBrowse.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousedown.bmp")
         End If
     End Sub
     Private Sub btnSaveBrowse_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSaveBrowse.MouseHover
-        btnSaveBrowse.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousehover.bmp")
+        btnSaveBrowse.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousehover.bmp")
     End Sub
     Private Sub btnSaveBrowse_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSaveBrowse.MouseLeave
-        btnSaveBrowse.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnback.bmp")
+        btnSaveBrowse.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnback.bmp")
     End Sub
 
     Private Sub btnFTPSetup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFTPSetup.Click
@@ -454,14 +454,14 @@ Public Class _2StepBackupWizard
     End Sub
     Private Sub btnFTPSetup_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnFTPSetup.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Left Then
-            btnFTPSetup.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousedown.bmp")
+            btnFTPSetup.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousedown.bmp")
         End If
     End Sub
     Private Sub btnFTPSetup_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFTPSetup.MouseHover
-        btnFTPSetup.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousehover.bmp")
+        btnFTPSetup.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousehover.bmp")
     End Sub
     Private Sub btnFTPSetup_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFTPSetup.MouseLeave
-        btnFTPSetup.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnback.bmp")
+        btnFTPSetup.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnback.bmp")
     End Sub
 
     Private Sub btnAddSchedule_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddSchedule.Click
@@ -503,14 +503,14 @@ Public Class _2StepBackupWizard
     End Sub
     Private Sub btnAddSchedule_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnAddSchedule.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Left Then
-            btnAddSchedule.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousedown.bmp")
+            btnAddSchedule.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousedown.bmp")
         End If
     End Sub
     Private Sub btnAddSchedule_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddSchedule.MouseHover
-        btnAddSchedule.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousehover.bmp")
+        btnAddSchedule.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousehover.bmp")
     End Sub
     Private Sub btnAddSchedule_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddSchedule.MouseLeave
-        btnAddSchedule.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnback.bmp")
+        btnAddSchedule.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnback.bmp")
     End Sub
 
     Private Sub CreateBackupTask(ByVal bRunNow As Boolean)
@@ -561,14 +561,14 @@ Public Class _2StepBackupWizard
     End Sub
     Private Sub btnRunNow_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnRunNow.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Left Then
-            btnRunNow.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousedown.bmp")
+            btnRunNow.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousedown.bmp")
         End If
     End Sub
     Private Sub btnRunNow_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRunNow.MouseHover
-        btnRunNow.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousehover.bmp")
+        btnRunNow.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousehover.bmp")
     End Sub
     Private Sub btnRunNow_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRunNow.MouseLeave
-        btnRunNow.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnback.bmp")
+        btnRunNow.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnback.bmp")
     End Sub
 
     Private Sub CheckTaskDirectory()

@@ -136,16 +136,16 @@ Public Class dates
         If e.Button = MouseButtons.Left Then
             ' Image.FromFile throws if the bitmap is missing from the images folder beside the
             ' executable, and keeps the file open while the image is in use.
-            OK_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousedown.bmp")
+            OK_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousedown.bmp")
         End If
     End Sub
 
     Private Sub OK_Button_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.MouseHover
-        OK_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousehover.bmp")
+        OK_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousehover.bmp")
     End Sub
 
     Private Sub OK_Button_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.MouseLeave
-        OK_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnback.bmp")
+        OK_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnback.bmp")
     End Sub
 
     Private Sub Cancel_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel_Button.Click
@@ -156,16 +156,16 @@ Public Class dates
 
     Private Sub Cancel_Button_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Cancel_Button.MouseDown
         If e.Button = MouseButtons.Left Then
-            Cancel_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousedown.bmp")
+            Cancel_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousedown.bmp")
         End If
     End Sub
 
     Private Sub Cancel_Button_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel_Button.MouseHover
-        Cancel_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousehover.bmp")
+        Cancel_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousehover.bmp")
     End Sub
 
     Private Sub Cancel_Button_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel_Button.MouseLeave
-        Cancel_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnback.bmp")
+        Cancel_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnback.bmp")
     End Sub
 
     Private Sub rbRunOneTimeOnly_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbRunOneTimeOnly.CheckedChanged
@@ -307,16 +307,16 @@ Public Class dates
 
     Private Sub btnAddDate_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnAddDate.MouseDown
         If e.Button = MouseButtons.Left Then
-            btnAddDate.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousedown.bmp")
+            btnAddDate.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousedown.bmp")
         End If
     End Sub
 
     Private Sub btnAddDate_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddDate.MouseHover
-        btnAddDate.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousehover.bmp")
+        btnAddDate.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousehover.bmp")
     End Sub
 
     Private Sub btnAddDate_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddDate.MouseLeave
-        btnAddDate.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnback.bmp")
+        btnAddDate.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnback.bmp")
     End Sub
 
     Private Sub btnRemoveDate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRemoveDate.Click
@@ -331,20 +331,20 @@ Public Class dates
 
     Private Sub btnRemoveDate_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnRemoveDate.MouseDown
         If e.Button = MouseButtons.Left Then
-            btnRemoveDate.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousedown.bmp")
+            btnRemoveDate.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousedown.bmp")
         End If
     End Sub
 
     Private Sub btnRemoveDate_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnRemoveDate.MouseUp
-        btnRemoveDate.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnback.bmp")
+        btnRemoveDate.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnback.bmp")
     End Sub
 
     Private Sub btnRemoveDate_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRemoveDate.MouseHover
-        btnRemoveDate.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousehover.bmp")
+        btnRemoveDate.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousehover.bmp")
     End Sub
 
     Private Sub btnRemoveDate_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRemoveDate.MouseLeave
-        btnRemoveDate.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnback.bmp")
+        btnRemoveDate.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnback.bmp")
     End Sub
 
     ''' <summary>
@@ -391,15 +391,15 @@ Public Class dates
     End Sub
 
     Private Sub btnResetRepeat_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnResetRepeat.MouseUp
-        btnResetRepeat.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnback.bmp")
+        btnResetRepeat.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnback.bmp")
     End Sub
 
     Private Sub btnResetRepeat_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnResetRepeat.MouseHover
-        btnResetRepeat.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousehover.bmp")
+        btnResetRepeat.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousehover.bmp")
     End Sub
 
     Private Sub btnResetRepeat_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnResetRepeat.MouseLeave
-        btnResetRepeat.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnback.bmp")
+        btnResetRepeat.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnback.bmp")
     End Sub
 
     Private Sub rbMonthly_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbMonthly.CheckedChanged

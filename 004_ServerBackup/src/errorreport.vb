@@ -32,17 +32,17 @@ Public Class errorreport
         If e.Button = Windows.Forms.MouseButtons.Left Then
             ' This reads from the images folder beside the executable on every press, and a
             ' missing file throws here.
-            OK_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousedown.bmp")
+            OK_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousedown.bmp")
         End If
     End Sub
 
     Private Sub OK_Button_MouseHover(sender As Object, e As EventArgs) Handles OK_Button.MouseHover
-        OK_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousehover.bmp")
+        OK_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousehover.bmp")
     End Sub
 
     Private Sub OK_Button_MouseLeave(sender As Object, e As EventArgs) Handles OK_Button.MouseLeave
         ' The idle look is restored from disk, not from the embedded btnback resource.
-        OK_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnback.bmp")
+        OK_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnback.bmp")
     End Sub
 
     Private Sub Cancel_Button_Click(sender As Object, e As EventArgs) Handles Cancel_Button.Click
@@ -52,15 +52,15 @@ Public Class errorreport
 
     Private Sub Cancel_Button_MouseDown(sender As Object, e As MouseEventArgs) Handles Cancel_Button.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Left Then
-            Cancel_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousedown.bmp")
+            Cancel_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousedown.bmp")
         End If
     End Sub
 
     Private Sub Cancel_Button_MouseHover(sender As Object, e As EventArgs) Handles Cancel_Button.MouseHover
-        Cancel_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousehover.bmp")
+        Cancel_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousehover.bmp")
     End Sub
 
     Private Sub Cancel_Button_MouseLeave(sender As Object, e As EventArgs) Handles Cancel_Button.MouseLeave
-        Cancel_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnback.bmp")
+        Cancel_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnback.bmp")
     End Sub
 End Class

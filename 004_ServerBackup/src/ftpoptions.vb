@@ -53,14 +53,14 @@ Public Class ftpoptions
         If e.Button = Windows.Forms.MouseButtons.Left Then
             ' Image.FromFile throws if the file is missing from the images folder beside the
             ' executable.
-            OK_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousedown.bmp")
+            OK_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousedown.bmp")
         End If
     End Sub
     Private Sub OK_Button_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles OK_Button.MouseHover
-        OK_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousehover.bmp")
+        OK_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousehover.bmp")
     End Sub
     Private Sub OK_Button_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles OK_Button.MouseLeave
-        OK_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnback.bmp")
+        OK_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnback.bmp")
     End Sub
 
     Private Sub Cancel_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel_Button.Click
@@ -75,14 +75,14 @@ Public Class ftpoptions
     End Sub
     Private Sub Cancel_Button_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles Cancel_Button.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Left Then
-            Cancel_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousedown.bmp")
+            Cancel_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousedown.bmp")
         End If
     End Sub
     Private Sub Cancel_Button_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles Cancel_Button.MouseHover
-        Cancel_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousehover.bmp")
+        Cancel_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousehover.bmp")
     End Sub
     Private Sub Cancel_Button_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Cancel_Button.MouseLeave
-        Cancel_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnback.bmp")
+        Cancel_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnback.bmp")
     End Sub
 
     Private Sub txtUsername_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtUsername.KeyDown
@@ -113,14 +113,14 @@ Public Class ftpoptions
     End Sub
     Private Sub btnTestFTPConnection_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles btnTestFTPConnection.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Left Then
-            btnTestFTPConnection.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousedown.bmp")
+            btnTestFTPConnection.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousedown.bmp")
         End If
     End Sub
     Private Sub btnTestFTPConnection_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnTestFTPConnection.MouseHover
-        btnTestFTPConnection.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousehover.bmp")
+        btnTestFTPConnection.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousehover.bmp")
     End Sub
     Private Sub btnTestFTPConnection_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnTestFTPConnection.MouseLeave
-        btnTestFTPConnection.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnback.bmp")
+        btnTestFTPConnection.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnback.bmp")
     End Sub
 
     Private Sub ftpoptions_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing

@@ -82,15 +82,15 @@ Public Class options
         If e.Button = Windows.Forms.MouseButtons.Left Then
             ' The image is read from the images folder on every event. Image.FromFile throws if
             ' that file is missing.
-            OK_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousedown.bmp")
+            OK_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousedown.bmp")
         End If
     End Sub
     Private Sub OK_Button_MouseHover(sender As Object, e As EventArgs) Handles OK_Button.MouseHover
-        OK_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousehover.bmp")
+        OK_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousehover.bmp")
     End Sub
 
     Private Sub OK_Button_MouseLeave(sender As Object, e As EventArgs) Handles OK_Button.MouseLeave
-        OK_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnback.bmp")
+        OK_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnback.bmp")
     End Sub
     Private Sub Cancel_Button_Click(sender As Object, e As EventArgs) Handles Cancel_Button.Click
         DialogResult = Windows.Forms.DialogResult.Cancel
@@ -98,16 +98,16 @@ Public Class options
     End Sub
     Private Sub Cancel_Button_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles Cancel_Button.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Left Then
-            Cancel_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousedown.bmp")
+            Cancel_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousedown.bmp")
         End If
     End Sub
 
     Private Sub Cancel_Button_MouseHover(sender As Object, e As EventArgs) Handles Cancel_Button.MouseHover
-        Cancel_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousehover.bmp")
+        Cancel_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousehover.bmp")
     End Sub
 
     Private Sub Cancel_Button_MouseLeave(sender As Object, e As EventArgs) Handles Cancel_Button.MouseLeave
-        Cancel_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnback.bmp")
+        Cancel_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnback.bmp")
     End Sub
 
     Private Sub btnBrowseFolder_Click(sender As Object, e As System.EventArgs) Handles btnBrowseFolder.Click
@@ -126,14 +126,14 @@ Public Class options
     End Sub
     Private Sub btnBrowseFolder_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles btnBrowseFolder.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Left Then
-            btnBrowseFolder.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousedown.bmp")
+            btnBrowseFolder.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousedown.bmp")
         End If
     End Sub
     Private Sub btnBrowseFolder_MouseHover(sender As Object, e As System.EventArgs) Handles btnBrowseFolder.MouseHover
-        btnBrowseFolder.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousehover.bmp")
+        btnBrowseFolder.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousehover.bmp")
     End Sub
     Private Sub btnBrowseFolder_MouseLeave(sender As Object, e As System.EventArgs) Handles btnBrowseFolder.MouseLeave
-        btnBrowseFolder.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnback.bmp")
+        btnBrowseFolder.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnback.bmp")
     End Sub
 
     Private Sub chkRunAppAtSystemStartup_CheckedChanged(sender As Object, e As System.EventArgs) Handles chkRunAppAtSystemStartup.CheckedChanged

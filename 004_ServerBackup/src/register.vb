@@ -108,15 +108,15 @@ Public Class register
 
     Private Sub btnRegister_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles btnRegister.MouseDown
         If (e.Button = System.Windows.Forms.MouseButtons.Left) Then
-            Me.btnRegister.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousedown.bmp")
+            Me.btnRegister.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousedown.bmp")
         End If
     End Sub
 
     Private Sub btnRegister_MouseHover(sender As Object, e As System.EventArgs) Handles btnRegister.MouseHover
-        Me.btnRegister.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousehover.bmp")
+        Me.btnRegister.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousehover.bmp")
     End Sub
 
     Private Sub btnRegister_MouseLeave(sender As Object, e As System.EventArgs) Handles btnRegister.MouseLeave
-        Me.btnRegister.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnback.bmp")
+        Me.btnRegister.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnback.bmp")
     End Sub
 End Class

@@ -17,16 +17,16 @@ Public Class trialwarning
         If e.Button = System.Windows.Forms.MouseButtons.Left Then
             ' Only a left press swaps the image. Images load from the images folder beside the
             ' executable on every event; a missing file throws.
-            OK_Button.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousedown.bmp")
+            OK_Button.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousedown.bmp")
         End If
     End Sub
 
     Private Sub OK_Button_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.MouseHover
-        OK_Button.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousehover.bmp")
+        OK_Button.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousehover.bmp")
     End Sub
 
     Private Sub OK_Button_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.MouseLeave
-        OK_Button.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnback.bmp")
+        OK_Button.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnback.bmp")
     End Sub
 
     Private Sub Cancel_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel_Button.Click
@@ -39,16 +39,16 @@ Public Class trialwarning
 
     Private Sub Cancel_Button_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Cancel_Button.MouseDown
         If e.Button = System.Windows.Forms.MouseButtons.Left Then
-            Cancel_Button.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousedown.bmp")
+            Cancel_Button.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousedown.bmp")
         End If
     End Sub
 
     Private Sub Cancel_Button_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel_Button.MouseHover
-        Cancel_Button.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousehover.bmp")
+        Cancel_Button.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousehover.bmp")
     End Sub
 
     Private Sub Cancel_Button_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel_Button.MouseLeave
-        Cancel_Button.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnback.bmp")
+        Cancel_Button.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnback.bmp")
     End Sub
 
     Private Sub trialwarning_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
