@@ -11,9 +11,10 @@ Public Class BackupTests
 #Region "Helpers"
 
     ''' <summary>
-    ''' Lists the task alone, selects it, clicks Run Task Now and waits until its panel has ended.
+    ''' Lists the task alone, selects it, clicks Run Task Now (or Run All Now) and waits until its
+    ''' panel has ended.
     ''' </summary>
-    Private Shared Function RunTaskNow(ByVal sTask As String) As BackupProcessControl
+    Private Shared Function RunTaskNow(ByVal sTask As String, Optional ByVal bRunAll As Boolean = False) As BackupProcessControl
         Dim ctlPanel As BackupProcessControl = Nothing
         Dim frm As Form1 = Nothing
         UiThread.Run(Sub()
@@ -21,12 +22,12 @@ Public Class BackupTests
                          frm.ClearTaskToolStripMenuItem.PerformClick()
                          Module1.AddExistingTask(sTask, -1, False)
                          frm.lvTasks.Items(0).Selected = True
-                         frm.RunTaskNowToolStripMenuItem.PerformClick()
+                         If bRunAll Then frm.RunAllNowToolStripMenuItem.PerformClick() Else frm.RunTaskNowToolStripMenuItem.PerformClick()
                          ctlPanel = Module1.startBackup.Panel1.Controls.OfType(Of BackupProcessControl).Last
                      End Sub)
-        ' The tray text of the end is set last, after the task file and the panel.
+        ' The tray text of the end (after "Executing : ...") is set last, after the task file.
         Assert.True(UiThread.WaitFor(Function() ctlPanel.BACKUP_STATE = BackupProcessControl.CURRENT_BACKUP_STATE.ENDED AndAlso
-                                                frm.NotifyIcon1.Text.EndsWith(" Ended"), 60))
+                                                Not frm.NotifyIcon1.Text.StartsWith("Executing : "), 60))
         Return ctlPanel
     End Function
 
@@ -68,6 +69,73 @@ Public Class BackupTests
         Return sData
     End Function
 
+    Private Shared Function StartFtpServer(ByVal sDir As String) As Process
+        Dim psi As New ProcessStartInfo("/usr/bin/python3", "-m pyftpdlib -i 127.0.0.1 -p 2121 -u user -P pass -d " & sDir & " -w")
+        psi.UseShellExecute = False
+        psi.RedirectStandardError = True
+        Dim prc As Process = Process.Start(psi)
+        ' Ready once it takes connections.
+        Dim dtEnd As Date = Now.AddSeconds(10)
+        Do
+            Try
+                Using tcp As New Net.Sockets.TcpClient("127.0.0.1", 2121)
+                End Using
+                Return prc
+            Catch ex As Net.Sockets.SocketException
+                Threading.Thread.Sleep(200)
+            End Try
+        Loop While Now < dtEnd
+        Return prc
+    End Function
+
+    Private Shared sDownloadDir As String
+    Private Shared arAnswered As New ArrayList
+
+    ''' <summary>
+    ''' Restores by history with the program's modal windows answered as the user would: a timer
+    ''' on the UI thread ticks inside their message loops.
+    ''' </summary>
+    Private Shared Function RestoreByHistory() As restore
+        arAnswered.Clear()
+        Using tmrAnswer As Timer = NewAnswerTimer()
+            Dim frm As Form1 = MainWindowTests.MainForm()
+            frm.lvTasks.Items(0).Selected = True
+            frm.RestoreByHistoryToolStripMenuItem.PerformClick()
+        End Using
+        Return Application.OpenForms.OfType(Of restore).Last
+    End Function
+
+    Private Shared Function NewAnswerTimer() As Timer
+        Dim tmrAnswer As New Timer With {.Interval = 100}
+        AddHandler tmrAnswer.Tick, AddressOf AnswerDialogs
+        tmrAnswer.Start()
+        Return tmrAnswer
+    End Function
+
+    Private Shared Sub AnswerDialogs(ByVal sender As Object, ByVal e As EventArgs)
+        For Each frm As Form In Application.OpenForms.Cast(Of Form).ToArray
+            If Not frm.Visible OrElse arAnswered.Contains(frm) Then Continue For
+            If TypeOf frm Is historydate OrElse TypeOf frm Is ftpoptions OrElse TypeOf frm Is FTPCopyLocal Then arAnswered.Add(frm)
+            If TypeOf frm Is historydate Then
+                ' The first date, with all its items.
+                DirectCast(frm, historydate).tvBackupDate.Nodes(0).Checked = True
+                DirectCast(frm, historydate).OK_Button.PerformClick()
+            ElseIf TypeOf frm Is ftpoptions Then
+                DirectCast(frm, ftpoptions).txtFTPServer.Text = "ftp://127.0.0.1:2121/"
+                DirectCast(frm, ftpoptions).txtUsername.Text = "user"
+                DirectCast(frm, ftpoptions).txtPassword.Text = "pass"
+                DirectCast(frm, ftpoptions).OK_Button.PerformClick()
+            ElseIf TypeOf frm Is FTPCopyLocal Then
+                ' Its FTP setup is modal as well; a timer does not tick again inside its own Tick.
+                Using tmrSetup As Timer = NewAnswerTimer()
+                    DirectCast(frm, FTPCopyLocal).btnFTPSetup.PerformClick()
+                End Using
+                DirectCast(frm, FTPCopyLocal).txtSaveFile2.Text = sDownloadDir
+                DirectCast(frm, FTPCopyLocal).btnProceed.PerformClick()
+            End If
+        Next
+    End Sub
+
 #End Region
 
     <Fact>
@@ -77,11 +145,20 @@ Public Class BackupTests
         Dim sTask As String = MainWindowTests.MakeTaskFile(sDir, "IncTask", sData & "*@!*", New String() {"BACKUP_TYPE=Incremental", "COMPRESSION_EXT=.sbf"})
         Try
             ' The first Incremental run has no earlier backup and runs as Full.
-            RunTaskNow(sTask)
+            Dim ctlPanel As BackupProcessControl = RunTaskNow(sTask)
             Assert.Equal("SUCCESS", TaskValue(sTask, "RESULT"))
             Assert.NotEqual("", TaskValue(sTask, "LAST_RUN_TIME"))
             Dim sFirst As String = TaskValue(sTask, "LAST_BACKUP_FILE")
             Assert.Equal("data/a.txt;data/b.txt", ArchiveNames(sFirst))
+            UiThread.Run(Sub()
+                             ' The panel's View Log shows the task log; Clear finished drops the ended panel.
+                             ctlPanel.btnViewLog.PerformClick()
+                             Dim frmLog As loginfo = Application.OpenForms.OfType(Of loginfo).Last
+                             Assert.Contains("Result : SUCCESS", frmLog.ListView1.Items.Cast(Of ListViewItem).Select(Function(li) li.Text))
+                             frmLog.Close()
+                             Module1.startBackup.ToolStripStatusLabelClearFinished.PerformClick()
+                             Assert.Empty(Module1.startBackup.Panel1.Controls.OfType(Of BackupProcessControl))
+                         End Sub)
 
             File.WriteAllText(Path.Combine(sData, "b.txt"), "second file, changed")
             RunTaskNow(sTask)
@@ -89,6 +166,47 @@ Public Class BackupTests
             Assert.NotEqual(sFirst, sSecond)
             ' Only the changed file, stored under its path as DotNetZip names a lone file.
             Assert.Matches("^[^;]*/data/b\.txt$", ArchiveNames(sSecond))
+        Finally
+            CloseBackupWindow()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CopyBackupReplacesOnlyOlderCopies()
+        Dim sDir As String = MainWindowTests.NewTempDir()
+        Dim sData As String = MakeSource(sDir)
+        Dim sTask As String = MainWindowTests.MakeTaskFile(sDir, "CopyTask", sData & "*@!*", New String() {"BACKUP_TYPE=Copy", "REPLACE_EXISTING_FILE_ACTION=0"})
+        Dim sCopyA As String = Path.Combine(sDir, "out", "data", "a.txt")
+        Dim sCopyB As String = Path.Combine(sDir, "out", "data", "b.txt")
+        Try
+            RunTaskNow(sTask, True)
+            Assert.Equal("first file", File.ReadAllText(sCopyA))
+            ' Rule 0 replaces a copy only with a newer file: a.txt's copy is newer, b.txt is changed.
+            File.WriteAllText(sCopyA, "kept")
+            File.SetLastWriteTime(sCopyA, Now.AddHours(1))
+            File.WriteAllText(Path.Combine(sData, "b.txt"), "changed")
+            File.SetLastWriteTime(Path.Combine(sData, "b.txt"), Now.AddHours(2))
+            RunTaskNow(sTask, True)
+            Assert.Equal("SUCCESS", TaskValue(sTask, "RESULT"))
+            Assert.Equal("kept", File.ReadAllText(sCopyA))
+            Assert.Equal("changed", File.ReadAllText(sCopyB))
+        Finally
+            CloseBackupWindow()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub HibernateAfterTheBackupKeepsTheTaskList()
+        Dim sDir As String = MainWindowTests.NewTempDir()
+        Dim sData As String = MakeSource(sDir)
+        Dim sTask As String = MainWindowTests.MakeTaskFile(sDir, "HibTask", sData & "*@!*", New String() {"BACKUP_TYPE=Full", "RUN_TASK_AT=Run Daily at 10:00:00 AM*@!*",
+                                                          "SHUTDOWN_PC_ENABLED=True", "SHUTDOWN_ACTION=Hibernate", "WAKE_UP=True"})
+        Try
+            RunTaskNow(sTask)
+            Assert.Equal("SUCCESS", TaskValue(sTask, "RESULT"))
+            ' The settings are saved before the power action, with the main window's task list.
+            Assert.Contains(sTask, TaskValue(Module1.SETTINGS_FILE, "TASKS"))
+            Assert.Contains("Hibernate , ", File.ReadAllText(Directory.GetFiles(Path.Combine(sDir, "logs"))(0)))
         Finally
             CloseBackupWindow()
         End Try
@@ -118,8 +236,98 @@ Public Class BackupTests
             Assert.True(UiThread.WaitFor(Function() frmRestore.btnStartStop.Text = "Start", 60))
             Assert.Equal("second file", File.ReadAllText(Path.Combine(sTarget, "ZipTask", "data", "b.txt")))
             Assert.Equal("first file", File.ReadAllText(Path.Combine(sTarget, "ZipTask", "data", "a.txt")))
+            Assert.Contains(Directory.GetFiles(Module1.RestoreLogPath, "restore_*.log"), Function(f) File.ReadAllText(f).Contains("Extracting : data/a.txt"))
+
+            ' Restore Selected restores the picked item alone.
+            Dim sSelected As String = Path.Combine(sDir, "selected")
+            UiThread.Run(Sub()
+                             frmRestore.TreeView1.SelectedNode = frmRestore.TreeView1.Nodes(0).Nodes(0).Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "a.txt")
+                             frmRestore.txtRestoreDir.Text = sSelected
+                             frmRestore.lbInfo.Text = ""
+                             frmRestore.btnRestoreSelected.PerformClick()
+                         End Sub)
+            Assert.True(UiThread.WaitFor(Function() frmRestore.lbInfo.Text = "Operation finished successfully!", 60))
+            Assert.Equal({"a.txt"}, Directory.GetFiles(Path.Combine(sSelected, "data")).Select(Function(f) Path.GetFileName(f)))
+
+            ' Restore by history opens the archive of the date picked.
+            UiThread.Run(Sub()
+                             frmRestore.Close()
+                             frmRestore = RestoreByHistory()
+                             Assert.Equal(TaskValue(sTask, "LAST_BACKUP_FILE"), frmRestore.TreeView1.Nodes(0).Text)
+                             Assert.Equal("data", frmRestore.TreeView1.Nodes(0).Nodes(0).Text)
+                         End Sub)
         Finally
             UiThread.Run(Sub() If frmRestore IsNot Nothing Then frmRestore.Close())
+            CloseBackupWindow()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub UploadToFtpAndRestoreByHistoryFromIt()
+        Dim sDir As String = MainWindowTests.NewTempDir()
+        Dim sData As String = MakeSource(sDir)
+        Dim sFtpDir As String = Path.Combine(sDir, "ftp")
+        Directory.CreateDirectory(sFtpDir)
+        Dim prcFtp As Process = StartFtpServer(sFtpDir)
+        Dim frmRestore As restore = Nothing
+        Try
+            Dim sTask As String = MainWindowTests.MakeTaskFile(sDir, "FtpTask", sData & "*@!*", New String() {"BACKUP_TYPE=Full", "Upload2FTP=True",
+                                                              "FTPServer=ftp://127.0.0.1:2121/", "Username=user", "Password=" & New Security().EncryptString("pass")})
+            RunTaskNow(sTask)
+            Assert.Equal("SUCCESS", TaskValue(sTask, "RESULT"))
+            Assert.Equal("data/a.txt;data/b.txt", ArchiveNames(Path.Combine(sFtpDir, "data.zip")))
+
+            ' Restore by history copies the FTP archive into a local folder first (FTPCopyLocal).
+            sDownloadDir = Path.Combine(sDir, "download")
+            Directory.CreateDirectory(sDownloadDir)
+            UiThread.Run(Sub()
+                             frmRestore = RestoreByHistory()
+                             Assert.Equal(Path.Combine(sDownloadDir, "data.zip"), frmRestore.TreeView1.Nodes(0).Text.Replace("\", "/"))
+                             Assert.Equal("data", frmRestore.TreeView1.Nodes(0).Nodes(0).Text)
+                         End Sub)
+        Finally
+            If Not prcFtp.HasExited Then prcFtp.Kill()
+            UiThread.Run(Sub() If frmRestore IsNot Nothing Then frmRestore.Close())
+            CloseBackupWindow()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub WeeklyScheduleGivesTheNextWeekdayAndTime()
+        Dim sDir As String = MainWindowTests.NewTempDir()
+        Dim sTask As String = MainWindowTests.MakeTaskFile(sDir, "WeeklyTask", "", New String() {"RUN_TASK_AT=Run Weekly at 10:00:00 AM on Monday Friday *@!*"})
+        Dim dtNext As Date = Today.AddHours(10)
+        Do While (dtNext.DayOfWeek <> DayOfWeek.Monday And dtNext.DayOfWeek <> DayOfWeek.Friday) OrElse dtNext <= Now
+            dtNext = dtNext.AddDays(1)
+        Loop
+        UiThread.Run(Sub()
+                         Dim frm As Form1 = MainWindowTests.MainForm()
+                         frm.ClearTaskToolStripMenuItem.PerformClick()
+                         Module1.AddExistingTask(sTask, -1, False)
+                         Assert.Equal(dtNext, CDate(frm.lvTasks.Items(0).SubItems(9).Text))
+                         ' The list is reloaded every minute: the next run stays right however often
+                         ' it is worked out.
+                         Dim sSchedule As String = frm.lvTasks.Items(0).SubItems(2).Text
+                         For i As Integer = 1 To 2100
+                             Module1.CalculateNextRun(sSchedule, 0)
+                         Next
+                         Assert.Equal(dtNext, CDate(Module1.CalculateNextRun(sSchedule, 0)))
+                     End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub FailedTaskIsRetriedByTheScheduler()
+        Dim sDir As String = MainWindowTests.NewTempDir()
+        MakeSource(sDir)
+        Dim sTask As String = MainWindowTests.MakeTaskFile(sDir, "RetryTask", Path.Combine(sDir, "missing") & "*@!*",
+                                                          New String() {"RUN_TASK_AT=Run Daily at 10:00:00 AM*@!*", "RETRY=True", "RETRY_EVERY=1 Minutes"})
+        Try
+            RunTaskNow(sTask)
+            Assert.Equal("FAILED", TaskValue(sTask, "RESULT"))
+            Assert.InRange(CDate(TaskValue(sTask, "NEXT_RUN")), Now, Now.AddMinutes(1))
+            ' The scheduler's timer starts the task again in that minute.
+            Assert.True(UiThread.WaitFor(Function() Module1.startBackup.Panel1.Controls.OfType(Of BackupProcessControl).Count = 2, 70))
+        Finally
             CloseBackupWindow()
         End Try
     End Sub

@@ -699,8 +699,8 @@ SKIP_BAD_SOURCE_FILE_NAME:
             If bSHUTDOWN_PC_ENABLED Then
                 If bBackupError Then
                     If bON_ERRORS_CANCEL_SHUTDOWN = False Then
-                        'SAVE SETTINGS ....
-                        WriteSettings()
+                        'SAVE SETTINGS .... (on the main window's thread, whose window they read)
+                        InvokeMethod(New System.Windows.Forms.MethodInvoker(AddressOf WriteSettings), True)
                         If bENABLE_LOG_FILE Then
                             objLog.Write2LogFile(sSHUTDOWN_ACTION & " , " & Now.ToString)
                         End If
@@ -716,8 +716,8 @@ SKIP_BAD_SOURCE_FILE_NAME:
                         'If Errors ocurred then don't shutdown or change power state...
                     End If
                 ElseIf bBackupError = False Then
-                    'SAVE SETTINGS ....
-                    WriteSettings()
+                    'SAVE SETTINGS .... (on the main window's thread, whose window they read)
+                    InvokeMethod(New System.Windows.Forms.MethodInvoker(AddressOf WriteSettings), True)
                     If bENABLE_LOG_FILE Then
                         objLog.Write2LogFile(sSHUTDOWN_ACTION & " , " & Now.ToString)
                     End If

@@ -57,7 +57,8 @@ Partial Public Class BackupProcessControl
             ' Only the file name is kept, so files with the same name from different folders share
             ' one temp path.
             sDestinationFile = sTempFolder & "\" & sDatafilename
-            iActionResult = CopyFile(sShadowLocation, sDestinationFile, 1)
+            ' Copied as kernel32 CopyFile with bFailIfExists did: an existing copy is kept.
+            If Not IO.File.Exists(sDestinationFile) Then IO.File.Copy(sShadowLocation, sDestinationFile)
             'remove the snapshot in case CopyFile fails to do it's job
             vshadow1.Dispose()
 
@@ -290,13 +291,14 @@ Partial Public Class BackupProcessControl
                 End If
 
                 Try
-                    ' The timeout is 36,000,000 ms, which is 10 hours.
-                    My.Computer.Network.UploadFile(sFile, sFTPServer & sTargetFolder, sFTPUsername, sFTPPassword, True, 36000000)
+                    ' The timeout is 36,000,000 ms, which is 10 hours. No progress window: the
+                    ' upload runs on the backup thread, and the panel shows the progress.
+                    My.Computer.Network.UploadFile(sFile, sFTPServer & sTargetFolder, sFTPUsername, sFTPPassword, False, 36000000)
                 Catch ex_ftp As Exception
                     ' On any upload error the file is copied to the temp folder and the upload is
                     ' tried once more. A second failure goes to the outer Catch.
                     sFile = CopyUsingExactDataCopyOptions(sFile, My.Computer.FileSystem.SpecialDirectories.Temp & "\" & IO.Path.GetFileName(sFile))
-                    My.Computer.Network.UploadFile(sFile, sFTPServer & sTargetFolder, sFTPUsername, sFTPPassword, True, 36000000)
+                    My.Computer.Network.UploadFile(sFile, sFTPServer & sTargetFolder, sFTPUsername, sFTPPassword, False, 36000000)
                 End Try
 
                 sFTPSavedFile = sFTPServer & sTargetFolder
@@ -339,7 +341,8 @@ SkipCopy:
 
             reqFTP = WebRequest.Create(fileUri)
             reqFTP.Credentials = New NetworkCredential(sFTPUsername, sFTPPassword)
-            reqFTP.Method = WebRequestMethods.Ftp.GetFileSize
+            ' Asked by its time (MDTM), not its size: a server in ASCII mode refuses SIZE.
+            reqFTP.Method = WebRequestMethods.Ftp.GetDateTimestamp
             Dim response As System.Net.FtpWebResponse
             response = reqFTP.GetResponse
         Catch ex As WebException
@@ -496,14 +499,16 @@ SkipCopy:
     Public Sub DoEndWorks(ByVal sErr As String, Optional ByVal bUpdateTaskFile As Boolean = True)
         Try
             ' A stopped run skips thread handling. Otherwise an unstarted thread is left alone, a
-            ' suspended one is only dropped, and any other one is aborted.
+            ' suspended one is only dropped, and any other one but the calling thread is aborted.
             If bkp_result <> BACKUP_RESULT.STOPED Then
                 If Not IsNothing(trd) Then
                     If (trd.ThreadState And ThreadState.Unstarted) <> 0 Then
                         Dim iUnstarted As Integer = 0
                     ElseIf InStr(trd.ThreadState.ToString, ThreadState.Suspended.ToString) > 0 Then
                         trd = Nothing
-                    Else
+                    ElseIf trd IsNot Thread.CurrentThread Then
+                        ' The backup thread's own errors end here, so it is not aborted: the
+                        ' result, next run and log below are still written.
                         trd.Abort()
                         trd = Nothing
                     End If

@@ -183,7 +183,7 @@ Public Class FTPCopyLocal
 
                 ' The progress UI is shown, and the timeout is 36000000 ms, which is 10 hours.
                 ' Overwrite is only allowed when the Overwrite option is selected.
-                My.Computer.Network.DownloadFile(sFile, sLocalFilename, sFTPUsername, sFTPPassword, True, 36000000, bOverwrite)
+                My.Computer.Network.DownloadFile(sFile, sLocalFilename, sFTPUsername, sFTPPassword, False, 36000000, bOverwrite)
 
                 sLocalFile = sLocalFilename
                 Me.DialogResult = Windows.Forms.DialogResult.OK

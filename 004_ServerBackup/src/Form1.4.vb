@@ -331,9 +331,9 @@ Partial Public Class Form1
                                                 End If
                                                 ' The last argument is overwrite. With False, an
                                                 ' existing target file raises an exception, which is
-                                                ' why the rename branch supplies a fresh name. True
-                                                ' for showUI shows the framework's progress dialog.
-                                                My.Computer.Network.DownloadFile(sData, sNewPath, objRestore.FTPUsername, objRestore.FTPPassword, True, 36000000, bOverwriteFile) 'gives an hour to download 36,000,000 milliseconds
+                                                ' why the rename branch supplies a fresh name. No
+                                                ' progress dialog (showUI False): it cannot open here.
+                                                My.Computer.Network.DownloadFile(sData, sNewPath, objRestore.FTPUsername, objRestore.FTPPassword, False, 36000000, bOverwriteFile) 'gives an hour to download 36,000,000 milliseconds
                                                 sConvertedFile = sNewPath
                                             End If
                                         End If
@@ -426,7 +426,8 @@ Partial Public Class Form1
         Try
             Dim request As System.Net.FtpWebRequest = System.Net.FtpWebRequest.Create(fileUri)
             request.Credentials = New System.Net.NetworkCredential(sFTPUsername, sFTPPassword)
-            request.Method = System.Net.WebRequestMethods.Ftp.GetFileSize
+            ' Asked by its time (MDTM), not its size: a server in ASCII mode refuses SIZE.
+            request.Method = System.Net.WebRequestMethods.Ftp.GetDateTimestamp
 
             'Get the FTP Server's Response.
             Dim response As System.Net.FtpWebResponse = request.GetResponse()

@@ -247,7 +247,8 @@ Private Function FTPFileExists(ByVal fileUri As String, ByVal sFTPUsername As St
         ' Get the object used to communicate with the server.
         Dim request As FtpWebRequest = DirectCast(WebRequest.Create(fileUri), FtpWebRequest)
         request.Credentials = New NetworkCredential(sFTPUsername, sFTPPassword)
-        request.Method = WebRequestMethods.Ftp.GetFileSize
+        ' Asked by its time (MDTM), not its size: a server in ASCII mode refuses SIZE.
+        request.Method = WebRequestMethods.Ftp.GetDateTimestamp
         Dim response As FtpWebResponse = DirectCast(request.GetResponse, FtpWebResponse)
     Catch ex As WebException
         Dim response As FtpWebResponse = DirectCast(ex.Response, FtpWebResponse)

@@ -72,6 +72,8 @@ Partial Module Module1
     Public Sub ShutdownComputer(ByVal sSHUTDOWN_ACTION As String, Optional ByVal bWakeUpOnSuspend As Boolean = False, _
                                 Optional ByVal dtNextRun As DateTime = Nothing)
         Dim hibernateWakeUp, suspendWakeUp As WakeUPTimer.WakeUP
+        ' A host that refuses the action leaves the finished backup's result as it is.
+        Try
         ' Action names must match exactly. Any other value does nothing.
         Select Case sSHUTDOWN_ACTION
             Case "Shutdown"
@@ -97,6 +99,8 @@ Partial Module Module1
                 End If
                 Application.SetSuspendState(PowerState.Suspend, True, False)
         End Select
+        Catch ex As Exception
+        End Try
     End Sub
 
     ''' <summary>

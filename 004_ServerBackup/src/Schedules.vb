@@ -22,15 +22,24 @@ Public Class Schedules
 
         Dim i As Integer
         Dim itemUser As String
-        sAr(iIndex, 0) = sItem
+        ' A set already held keeps its row and its old items are dropped, so working out the
+        ' next run again and again does not fill the array.
+        Dim iRow As Integer = iIndex
+        For i = 0 To iIndex - 1
+            If sAr(i, 0) = sItem Then iRow = i : Exit For
+        Next
+        For i = 1 To sAr.GetUpperBound(1)
+            sAr(iRow, i) = Nothing
+        Next
+        sAr(iRow, 0) = sItem
         If Not IsNothing(sSubItems) Then
             i = 1
             For Each itemUser In sSubItems
-                sAr(iIndex, i) = itemUser
+                sAr(iRow, i) = itemUser
                 i += 1
             Next
         End If
-        iIndex += 1
+        If iRow = iIndex Then iIndex += 1
     End Sub
     Public Function ExistsInRunningTasks(ByVal sValue As String, ByVal ar As ArrayList) As Object
         Dim i, j, l As Integer
@@ -61,7 +70,9 @@ Public Class Schedules
         For i = 0 To sAr.GetUpperBound(0)
             If sAr(i, 0) = sValue1 Then
                 For j = 1 To sAr.GetUpperBound(1)
-                    If sAr(i, j) = sValue2 Then Return True
+                    ' A date matches the same moment written with or without seconds, as the
+                    ' Next Run column shows it.
+                    If sAr(i, j) = sValue2 OrElse (IsDate(sAr(i, j)) AndAlso IsDate(sValue2) AndAlso CDate(sAr(i, j)) = CDate(sValue2)) Then Return True
                 Next
             End If
         Next

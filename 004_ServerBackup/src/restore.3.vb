@@ -251,7 +251,7 @@ Partial Public Class restore
                     If Not sFTPDir.EndsWith("/") Then
                         sFTPDir = sFTPDir & "/"
                     End If
-                    ' One SIZE request per entry decides whether to recurse.
+                    ' One MDTM request per entry decides whether to recurse.
                     bIsFile = FTPIsFile(sFTPDir & sDirList)
 
                     nodeA = node.Nodes.Add(sDirList, GetPathLastDirectoryName(sDirList))
@@ -283,13 +283,14 @@ Partial Public Class restore
                 Try
                     Dim requestFileDateTime As System.Net.FtpWebRequest = DirectCast(System.Net.WebRequest.Create(fileUri), System.Net.FtpWebRequest)
                     requestFileDateTime.Credentials = New System.Net.NetworkCredential(sUsername, sPassword)
-                    requestFileDateTime.Method = System.Net.WebRequestMethods.Ftp.GetFileSize
+                    ' Asked by its time (MDTM), not its size: a server in ASCII mode refuses SIZE.
+                    requestFileDateTime.Method = System.Net.WebRequestMethods.Ftp.GetDateTimestamp
                     Dim response As System.Net.FtpWebResponse = requestFileDateTime.GetResponse()
                 Catch webEx As System.Net.WebException
                     Dim response As System.Net.FtpWebResponse = DirectCast(webEx.Response, System.Net.FtpWebResponse)
                     ' Only a 550 reply makes this False. Non-FTP URIs, a successful reply and any
                     ' other error all count as a file. Directories are told apart by this 550
-                    ' reply to the SIZE request.
+                    ' reply to the MDTM request.
                     If System.Net.FtpStatusCode.ActionNotTakenFileUnavailable = response.StatusCode Then
                         Return False
                     End If
@@ -388,10 +389,10 @@ Partial Public Class restore
                             System.IO.File.Delete(destPath & "\" & sFTPDirRest.Replace("/", "\"))
                         End If
                     End If
-                    ' The arguments are showUI True, a timeout of 36,000,000 ms (10 hours) and
+                    ' The arguments are showUI False, a timeout of 36,000,000 ms (10 hours) and
                     ' overwrite True. An existing target is therefore replaced even when no branch
                     ' above deleted it.
-                    My.Computer.Network.DownloadFile(sFTPBaseDir & sFTPDirRest, destPath & "\" & sFTPDirRest.Replace("/", "\"), sUsername, sPassword, True, 36000000, True)
+                    My.Computer.Network.DownloadFile(sFTPBaseDir & sFTPDirRest, destPath & "\" & sFTPDirRest.Replace("/", "\"), sUsername, sPassword, False, 36000000, True)
                     SetControlPropertyValue(lbInfo, "Text", "Copying file : " & sourcePath & sFilesList)
                     objlog.Write2LogFile("Copying file : " & sourcePath & sFilesList)
                 End If
@@ -520,7 +521,7 @@ Partial Public Class restore
                 End If
                 ' The download settings match DownloadFTPDirSubDirs: UI shown, 10 hour timeout,
                 ' overwrite on.
-                My.Computer.Network.DownloadFile(sSourceFile, sTargetFile & "\" & sRestFTPPAth.Replace("/", "\"), sUsername, sPassword, True, 36000000, True)
+                My.Computer.Network.DownloadFile(sSourceFile, sTargetFile & "\" & sRestFTPPAth.Replace("/", "\"), sUsername, sPassword, False, 36000000, True)
                 SetControlPropertyValue(lbInfo, "Text", "Copying file: " & sSourceFile)
                 objlog.Write2LogFile("Copying file: " & sSourceFile)
                 InvokeMethod(New MethodInvoker(AddressOf ProgressPerformStep), True)
@@ -575,7 +576,8 @@ Partial Public Class restore
         Try
             Dim requestFileDateTime As System.Net.FtpWebRequest = DirectCast(System.Net.WebRequest.Create(fileUri), System.Net.FtpWebRequest)
             requestFileDateTime.Credentials = New System.Net.NetworkCredential(sUser, sPass)
-            requestFileDateTime.Method = System.Net.WebRequestMethods.Ftp.GetFileSize
+            ' Asked by its time (MDTM), not its size: a server in ASCII mode refuses SIZE.
+            requestFileDateTime.Method = System.Net.WebRequestMethods.Ftp.GetDateTimestamp
             Dim response As System.Net.FtpWebResponse = requestFileDateTime.GetResponse()
         Catch webEx As System.Net.WebException
             Dim response As System.Net.FtpWebResponse = DirectCast(webEx.Response, System.Net.FtpWebResponse)

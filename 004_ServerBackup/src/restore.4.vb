@@ -271,7 +271,7 @@ Partial Public Class restore
                 End If
 
                 ' The timeout is in milliseconds: 36,000,000 ms = 36,000 s = 10 hours.
-                My.Computer.Network.UploadFile(sFile, sFTPServer & strFTPfile, sUsername, sPassword, True, 36000000)
+                My.Computer.Network.UploadFile(sFile, sFTPServer & strFTPfile, sUsername, sPassword, False, 36000000)
                 sFTPSavedFile = sFTPServer & strFTPfile
                 sLabelInfoMsg = "File uploaded to " & sFTPServer & " Successfully."
                 InvokeMethod(AddressOf LabelInfoMsg, True)
