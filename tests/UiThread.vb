@@ -61,4 +61,24 @@ End Class
 
 <CollectionDefinition("UI", DisableParallelization:=True)>
 Public Class UiCollection
+    Implements ICollectionFixture(Of UiCleanup)
+End Class
+
+''' <summary>
+''' After the last UI test the windows are disposed and the finalizers run while the display is
+''' still open: Mono's finalizers of window parts fail once it is gone, and so would the run.
+''' </summary>
+Public Class UiCleanup
+    Implements IDisposable
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        UiThread.Run(Sub()
+                         For Each frm As Form In Application.OpenForms.Cast(Of Form).ToArray
+                             frm.Dispose()
+                         Next
+                     End Sub)
+        GC.Collect()
+        GC.WaitForPendingFinalizers()
+    End Sub
+
 End Class
