@@ -504,16 +504,16 @@ Partial Public Class BackupProcessControl
         If e.Button = Windows.Forms.MouseButtons.Left Then
             ' Each mouse event loads a new image file from the images folder next to the
             ' executable. The file must exist there, because these handlers have no Try block.
-            btnStartStop.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousedown.bmp")
+            btnStartStop.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousedown.bmp")
         End If
     End Sub
 
     Private Sub btnStartStop_MouseHover(sender As Object, e As EventArgs) Handles btnStartStop.MouseHover
-        btnStartStop.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousehover.bmp")
+        btnStartStop.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousehover.bmp")
     End Sub
 
     Private Sub btnStartStop_MouseLeave(sender As Object, e As EventArgs) Handles btnStartStop.MouseLeave
-        btnStartStop.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnback.bmp")
+        btnStartStop.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnback.bmp")
     End Sub
 
 
@@ -597,16 +597,16 @@ Partial Public Class BackupProcessControl
 
     Private Sub btnCancel_MouseDown(sender As Object, e As MouseEventArgs) Handles btnCancel.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Left Then
-            btnCancel.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousedown.bmp")
+            btnCancel.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousedown.bmp")
         End If
     End Sub
 
     Private Sub btnCancel_MouseHover(sender As Object, e As EventArgs) Handles btnCancel.MouseHover
-        btnCancel.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousehover.bmp")
+        btnCancel.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousehover.bmp")
     End Sub
 
     Private Sub btnCancel_MouseLeave(sender As Object, e As EventArgs) Handles btnCancel.MouseLeave
-        btnCancel.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnback.bmp")
+        btnCancel.BackgroundImage = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnback.bmp")
     End Sub
 
     ''' <summary>

@@ -252,17 +252,17 @@ Partial Public Class BackupProcessControl
         If e.Button = Windows.Forms.MouseButtons.Left Then
             ' Bitmaps load from the images folder under the application folder on every event. A
             ' missing file raises, since these handlers have no Try.
-            btnViewLog.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousedown.bmp")
+            btnViewLog.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousedown.bmp")
         End If
     End Sub
 
     Private Sub btnViewLog_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnViewLog.MouseHover
-        btnViewLog.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousehover.bmp")
+        btnViewLog.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousehover.bmp")
     End Sub
 
 
     Private Sub btnViewLog_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnViewLog.MouseLeave
-        btnViewLog.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnback.bmp")
+        btnViewLog.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnback.bmp")
     End Sub
 
     ''' <summary>

@@ -117,16 +117,16 @@ Public Class FTPFrom2
 		If e.Button = Windows.Forms.MouseButtons.Left Then
 			' The image is read from an "images" folder beside the executable on every event.
 			' Image.FromFile throws if that file is missing.
-			Me.OK_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousedown.bmp")
+			Me.OK_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousedown.bmp")
 		End If
 	End Sub
 
 	Private Sub OK_Button_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles OK_Button.MouseHover
-		Me.OK_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousehover.bmp")
+		Me.OK_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousehover.bmp")
 	End Sub
 
 	Private Sub OK_Button_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles OK_Button.MouseLeave
-		Me.OK_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnback.bmp")
+		Me.OK_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnback.bmp")
 	End Sub
 
 	Private Sub Cancel_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel_Button.Click
@@ -148,16 +148,16 @@ Public Class FTPFrom2
 
 	Private Sub Cancel_Button_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Cancel_Button.MouseDown
 		If e.Button = Windows.Forms.MouseButtons.Left Then
-			Me.Cancel_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousedown.bmp")
+			Me.Cancel_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousedown.bmp")
 		End If
 	End Sub
 
 	Private Sub Cancel_Button_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles Cancel_Button.MouseHover
-		Me.Cancel_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousehover.bmp")
+		Me.Cancel_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousehover.bmp")
 	End Sub
 
 	Private Sub Cancel_Button_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Cancel_Button.MouseLeave
-		Me.Cancel_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnback.bmp")
+		Me.Cancel_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnback.bmp")
 	End Sub
 
 	''' <summary>
@@ -201,16 +201,16 @@ Public Class FTPFrom2
 
 	Private Sub btnTestFTPConnectionFrom_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnTestFTPConnectionFrom.MouseDown
 		If e.Button = Windows.Forms.MouseButtons.Left Then
-			Me.btnTestFTPConnectionFrom.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousedown.bmp")
+			Me.btnTestFTPConnectionFrom.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousedown.bmp")
 		End If
 	End Sub
 
 	Private Sub btnTestFTPConnectionFrom_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnTestFTPConnectionFrom.MouseHover
-		Me.btnTestFTPConnectionFrom.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousehover.bmp")
+		Me.btnTestFTPConnectionFrom.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousehover.bmp")
 	End Sub
 
 	Private Sub btnTestFTPConnectionFrom_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnTestFTPConnectionFrom.MouseLeave
-		Me.btnTestFTPConnectionFrom.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnback.bmp")
+		Me.btnTestFTPConnectionFrom.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnback.bmp")
 	End Sub
 
 	Private Sub btnTestFTPConnection2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTestFTPConnection2.Click
@@ -230,16 +230,16 @@ Public Class FTPFrom2
 
 	Private Sub btnTestFTPConnection2_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnTestFTPConnection2.MouseDown
 		If e.Button = Windows.Forms.MouseButtons.Left Then
-			Me.btnTestFTPConnection2.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousedown.bmp")
+			Me.btnTestFTPConnection2.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousedown.bmp")
 		End If
 	End Sub
 
 	Private Sub btnTestFTPConnection2_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnTestFTPConnection2.MouseHover
-		Me.btnTestFTPConnection2.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousehover.bmp")
+		Me.btnTestFTPConnection2.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousehover.bmp")
 	End Sub
 
 	Private Sub btnTestFTPConnection2_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnTestFTPConnection2.MouseLeave
-		Me.btnTestFTPConnection2.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnback.bmp")
+		Me.btnTestFTPConnection2.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnback.bmp")
 	End Sub
 
 	Private Sub FTPFrom2_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing

@@ -405,14 +405,14 @@ Public Class historydate
     ''' </summary>
     Private Sub OK_Button_MouseDown(sender As Object, e As MouseEventArgs) Handles OK_Button.MouseDown
         If (e.Button = Windows.Forms.MouseButtons.Left) Then
-            OK_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath + "\images\btnmousedown.bmp")
+            OK_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath + "/images/btnmousedown.bmp")
         End If
     End Sub
     Private Sub OK_Button_MouseHover(sender As Object, e As EventArgs) Handles OK_Button.MouseHover
-        OK_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath + "\images\btnmousehover.bmp")
+        OK_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath + "/images/btnmousehover.bmp")
     End Sub
     Private Sub OK_Button_MouseLeave(sender As Object, e As EventArgs) Handles OK_Button.MouseLeave
-        OK_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath + "\images\btnback.bmp")
+        OK_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath + "/images/btnback.bmp")
     End Sub
 
     Private Sub Cancel_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel_Button.Click
@@ -422,14 +422,14 @@ Public Class historydate
     End Sub
     Private Sub Cancel_Button_MouseDown(sender As Object, e As MouseEventArgs) Handles Cancel_Button.MouseDown
         If (e.Button = Windows.Forms.MouseButtons.Left) Then
-            Cancel_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath + "\images\btnmousedown.bmp")
+            Cancel_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath + "/images/btnmousedown.bmp")
         End If
     End Sub
     Private Sub Cancel_Button_MouseHover(sender As Object, e As EventArgs) Handles Cancel_Button.MouseHover
-        Cancel_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath + "\images\btnmousehover.bmp")
+        Cancel_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath + "/images/btnmousehover.bmp")
     End Sub
     Private Sub Cancel_Button_MouseLeave(sender As Object, e As EventArgs) Handles Cancel_Button.MouseLeave
-        Cancel_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath + "\images\btnback.bmp")
+        Cancel_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath + "/images/btnback.bmp")
     End Sub
 
     ''' <summary>
@@ -456,14 +456,14 @@ Public Class historydate
     End Sub
     Private Sub btnExpandAll_MouseDown(sender As Object, e As MouseEventArgs) Handles btnExpandAll.MouseDown
         If (e.Button = Windows.Forms.MouseButtons.Left) Then
-            btnExpandAll.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath + "\images\btnmousedown.bmp")
+            btnExpandAll.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath + "/images/btnmousedown.bmp")
         End If
     End Sub
     Private Sub btnExpandAll_MouseHover(sender As Object, e As EventArgs) Handles btnExpandAll.MouseHover
-        btnExpandAll.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath + "\images\btnmousehover.bmp")
+        btnExpandAll.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath + "/images/btnmousehover.bmp")
     End Sub
     Private Sub btnExpandAll_MouseLeave(sender As Object, e As EventArgs) Handles btnExpandAll.MouseLeave
-        btnExpandAll.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath + "\images\btnback.bmp")
+        btnExpandAll.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath + "/images/btnback.bmp")
     End Sub
 
     Private Sub btnCollapseAll_Click(sender As Object, e As EventArgs) Handles btnCollapseAll.Click
@@ -476,14 +476,14 @@ Public Class historydate
     End Sub
     Private Sub btnCollapseAll_MouseDown(sender As Object, e As MouseEventArgs) Handles btnCollapseAll.MouseDown
         If (e.Button = Windows.Forms.MouseButtons.Left) Then
-            btnCollapseAll.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath + "\images\btnmousedown.bmp")
+            btnCollapseAll.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath + "/images/btnmousedown.bmp")
         End If
     End Sub
     Private Sub btnCollapseAll_MouseHover(sender As Object, e As EventArgs) Handles btnCollapseAll.MouseHover
-        btnCollapseAll.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath + "\images\btnmousehover.bmp")
+        btnCollapseAll.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath + "/images/btnmousehover.bmp")
     End Sub
     Private Sub btnCollapseAll_MouseLeave(sender As Object, e As EventArgs) Handles btnCollapseAll.MouseLeave
-        btnCollapseAll.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath + "\images\btnback.bmp")
+        btnCollapseAll.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath + "/images/btnback.bmp")
     End Sub
 
     Private Sub btnDeleteFromHistory_Click(sender As Object, e As EventArgs) Handles btnDeleteFromHistory.Click
@@ -569,14 +569,14 @@ Public Class historydate
     End Sub
     Private Sub btnDeleteFromHistory_MouseDown(sender As Object, e As MouseEventArgs) Handles btnDeleteFromHistory.MouseDown
         If (e.Button = Windows.Forms.MouseButtons.Left) Then
-            btnDeleteFromHistory.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath + "\images\btnmousedown.bmp")
+            btnDeleteFromHistory.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath + "/images/btnmousedown.bmp")
         End If
     End Sub
     Private Sub btnDeleteFromHistory_MouseHover(sender As Object, e As EventArgs) Handles btnDeleteFromHistory.MouseHover
-        btnDeleteFromHistory.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath + "\images\btnmousehover.bmp")
+        btnDeleteFromHistory.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath + "/images/btnmousehover.bmp")
     End Sub
     Private Sub btnDeleteFromHistory_MouseLeave(sender As Object, e As EventArgs) Handles btnDeleteFromHistory.MouseLeave
-        btnDeleteFromHistory.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath + "\images\btnback.bmp")
+        btnDeleteFromHistory.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath + "/images/btnback.bmp")
     End Sub
 
     Private Sub btnClearHistory_Click(sender As Object, e As EventArgs) Handles btnClearHistory.Click
@@ -615,13 +615,13 @@ Public Class historydate
     End Sub
     Private Sub btnClearHistory_MouseDown(sender As Object, e As MouseEventArgs) Handles btnClearHistory.MouseDown
         If (e.Button = Windows.Forms.MouseButtons.Left) Then
-            btnClearHistory.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath + "\images\btnmousedown.bmp")
+            btnClearHistory.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath + "/images/btnmousedown.bmp")
         End If
     End Sub
     Private Sub btnClearHistory_MouseHover(sender As Object, e As EventArgs) Handles btnClearHistory.MouseHover
-        btnClearHistory.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath + "\images\btnmousehover.bmp")
+        btnClearHistory.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath + "/images/btnmousehover.bmp")
     End Sub
     Private Sub btnClearHistory_MouseLeave(sender As Object, e As EventArgs) Handles btnClearHistory.MouseLeave
-        btnClearHistory.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath + "\images\btnback.bmp")
+        btnClearHistory.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath + "/images/btnback.bmp")
     End Sub
 End Class

@@ -104,7 +104,7 @@ Public Class loginfo
         If e.Button = Windows.Forms.MouseButtons.Left Then 'If user press left mouse button
             ' The bitmap is read from disk on every press from the images folder under the
             ' application directory. It must exist there, because this handler has no Try.
-            btnOpenLog.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousedown.bmp") 'Change button image
+            btnOpenLog.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousedown.bmp") 'Change button image
         End If
     End Sub
 
@@ -116,7 +116,7 @@ Public Class loginfo
     ''' <remarks></remarks>
     Private Sub btnOpenLog_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOpenLog.MouseHover
         ' This reloads from disk on each hover, the same way as MouseDown.
-        btnOpenLog.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousehover.bmp") 'Change button image
+        btnOpenLog.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousehover.bmp") 'Change button image
     End Sub
 
     ''' <summary>
@@ -126,7 +126,7 @@ Public Class loginfo
     ''' <param name="e">Event Arguments</param>
     ''' <remarks></remarks>
     Private Sub btnOpenLog_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOpenLog.MouseLeave
-        btnOpenLog.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnback.bmp") 'Change button image
+        btnOpenLog.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnback.bmp") 'Change button image
     End Sub
 
 
@@ -242,7 +242,7 @@ Public Class loginfo
     ''' <remarks></remarks>
     Private Sub btnExport_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnExport.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Left Then 'If user press left mouse button
-            btnExport.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousedown.bmp") 'Change button image
+            btnExport.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousedown.bmp") 'Change button image
         End If
     End Sub
 
@@ -253,7 +253,7 @@ Public Class loginfo
     ''' <param name="e">Event Arguments</param>
     ''' <remarks></remarks>
     Private Sub btnExport_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnExport.MouseHover
-        btnExport.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousehover.bmp")  'Change button image
+        btnExport.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousehover.bmp")  'Change button image
     End Sub
 
     ''' <summary>
@@ -263,7 +263,7 @@ Public Class loginfo
     ''' <param name="e">Event Arguments</param>
     ''' <remarks></remarks>
     Private Sub btnExport_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnExport.MouseLeave
-        btnExport.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnback.bmp")  'Change button image
+        btnExport.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnback.bmp")  'Change button image
     End Sub
 
 End Class

@@ -401,16 +401,16 @@ Partial Public Class restore
 
     Private Sub btnRestoreCompressedFile_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles btnRestoreCompressedFile.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Left Then
-            btnRestoreCompressedFile.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousedown.bmp")
+            btnRestoreCompressedFile.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousedown.bmp")
         End If
     End Sub
 
     Private Sub btnRestoreCompressedFile_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRestoreCompressedFile.MouseHover
-        btnRestoreCompressedFile.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousehover.bmp")
+        btnRestoreCompressedFile.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousehover.bmp")
     End Sub
 
     Private Sub btnRestoreCompressedFile_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRestoreCompressedFile.MouseLeave
-        btnRestoreCompressedFile.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnback.bmp")
+        btnRestoreCompressedFile.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnback.bmp")
     End Sub
 
     Private Sub RemoveItem()
@@ -435,16 +435,16 @@ Partial Public Class restore
 
     Private Sub btnRestoreSelected_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles btnRestoreSelected.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Left Then
-            btnRestoreSelected.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousedown.bmp")
+            btnRestoreSelected.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousedown.bmp")
         End If
     End Sub
 
     Private Sub btnRestoreSelected_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRestoreSelected.MouseHover
-        btnRestoreSelected.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousehover.bmp")
+        btnRestoreSelected.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousehover.bmp")
     End Sub
 
     Private Sub btnRestoreSelected_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRestoreSelected.MouseLeave
-        btnRestoreSelected.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnback.bmp")
+        btnRestoreSelected.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnback.bmp")
     End Sub
 
     Private Sub btnBrowseFolder_Click(sender As System.Object, e As System.EventArgs) Handles btnBrowseFolder.Click
@@ -473,16 +473,16 @@ Partial Public Class restore
     End Sub
     Private Sub btnBrowseFolder_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles btnBrowseFolder.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Left Then
-            btnBrowseFolder.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousedown.bmp")
+            btnBrowseFolder.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousedown.bmp")
         End If
     End Sub
 
     Private Sub btnBrowseFolder_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBrowseFolder.MouseHover
-        btnBrowseFolder.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousehover.bmp")
+        btnBrowseFolder.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousehover.bmp")
     End Sub
 
     Private Sub btnBrowseFolder_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBrowseFolder.MouseLeave
-        btnBrowseFolder.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnback.bmp")
+        btnBrowseFolder.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnback.bmp")
     End Sub
 
     Private Sub btnCleaList_Click(sender As System.Object, e As System.EventArgs) Handles btnCleaList.Click
@@ -491,16 +491,16 @@ Partial Public Class restore
 
     Private Sub btnCleaList_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles btnCleaList.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Left Then
-            btnCleaList.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousedown.bmp")
+            btnCleaList.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousedown.bmp")
         End If
     End Sub
 
     Private Sub btnCleaList_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCleaList.MouseHover
-        btnCleaList.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousehover.bmp")
+        btnCleaList.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousehover.bmp")
     End Sub
 
     Private Sub btnCleaList_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCleaList.MouseLeave
-        btnCleaList.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnback.bmp")
+        btnCleaList.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnback.bmp")
     End Sub
 
     Private Sub btnStartStop_Click(sender As System.Object, e As System.EventArgs) Handles btnStartStop.Click
@@ -584,16 +584,16 @@ Partial Public Class restore
 
     Private Sub btnStartStop_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles btnStartStop.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Left Then
-            btnStartStop.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousedown.bmp")
+            btnStartStop.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousedown.bmp")
         End If
     End Sub
 
     Private Sub btnStartStop_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStartStop.MouseHover
-        btnStartStop.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousehover.bmp")
+        btnStartStop.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousehover.bmp")
     End Sub
 
     Private Sub btnStartStop_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStartStop.MouseLeave
-        btnStartStop.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnback.bmp")
+        btnStartStop.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnback.bmp")
     End Sub
 
     Private Sub KickoffExtract()

@@ -551,16 +551,16 @@ Partial Public Class restore
         If e.Button = Windows.Forms.MouseButtons.Left Then
             ' The picture is loaded from the images folder beside the executable on every event; a
             ' missing file makes FromFile throw.
-            btnCancel.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousedown.bmp")
+            btnCancel.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousedown.bmp")
         End If
     End Sub
 
     Private Sub btnCancel_MouseHover(sender As Object, e As EventArgs) Handles btnCancel.MouseHover
-        btnCancel.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousehover.bmp")
+        btnCancel.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousehover.bmp")
     End Sub
 
     Private Sub btnCancel_MouseLeave(sender As Object, e As EventArgs) Handles btnCancel.MouseLeave
-        btnCancel.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnback.bmp")
+        btnCancel.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnback.bmp")
     End Sub
 
     Private Function CalcLabelPercentValue(ByVal iProgressMaxValue As Integer) As Double
@@ -597,16 +597,16 @@ Partial Public Class restore
 
     Private Sub btnRemoveItem_MouseDown(sender As Object, e As MouseEventArgs) Handles btnRemoveItem.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Left Then
-            btnRemoveItem.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousedown.bmp")
+            btnRemoveItem.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousedown.bmp")
         End If
     End Sub
 
     Private Sub btnRemoveItem_MouseHover(sender As Object, e As EventArgs) Handles btnRemoveItem.MouseHover
-        btnRemoveItem.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousehover.bmp")
+        btnRemoveItem.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousehover.bmp")
     End Sub
 
     Private Sub btnRemoveItem_MouseLeave(sender As Object, e As EventArgs) Handles btnRemoveItem.MouseLeave
-        btnRemoveItem.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnback.bmp")
+        btnRemoveItem.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnback.bmp")
     End Sub
 
     Private Sub btnViewLog_Click(sender As Object, e As EventArgs) Handles btnViewLog.Click
@@ -629,7 +629,7 @@ Partial Public Class restore
 
     Private Sub btnViewLog_MouseDown(sender As Object, e As MouseEventArgs) Handles btnViewLog.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Left Then
-            btnViewLog.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousedown.bmp")
+            btnViewLog.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousedown.bmp")
         End If
     End Sub
 

@@ -12,10 +12,10 @@ Partial Public Class restore
 
 #Region "btnViewLog"
     Private Sub btnViewLog_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnViewLog.MouseHover
-        btnViewLog.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousehover.bmp")
+        btnViewLog.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousehover.bmp")
     End Sub
     Private Sub btnViewLog_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnViewLog.MouseLeave
-        btnViewLog.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnback.bmp")
+        btnViewLog.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnback.bmp")
     End Sub
 #End Region
 #Region "btnRestoreSelected"
@@ -187,14 +187,14 @@ gg:
     End Sub
     Private Sub btnFTPSetup_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnFTPSetup.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Left Then
-            btnFTPSetup.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousedown.bmp")
+            btnFTPSetup.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousedown.bmp")
         End If
     End Sub
     Private Sub btnFTPSetup_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnFTPSetup.MouseHover
-        btnFTPSetup.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnmousehover.bmp")
+        btnFTPSetup.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnmousehover.bmp")
     End Sub
     Private Sub btnFTPSetup_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnFTPSetup.MouseLeave
-        btnFTPSetup.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\images\btnback.bmp")
+        btnFTPSetup.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnback.bmp")
     End Sub
 #End Region 'FTP Setup
 #Region "Restore Options"
