@@ -6,7 +6,7 @@ cd "$(dirname "$0")"
 # program's connection check and an SMTP server keeps the mail it gets in a maildir
 # (tests read it). A server already running keeps its port; the new one just exits.
 grep -q "www.google.com" /etc/hosts || echo "127.0.0.1 www.google.com smtpout.europe.secureserver.net" >> /etc/hosts
-(/usr/bin/python3 -m http.server 80 --bind 127.0.0.1 >/dev/null 2>&1 &)
+(/usr/bin/python3 -m http.server 80 --bind 127.0.0.1 --directory / >/dev/null 2>&1 &)
 (/usr/bin/python3 -m aiosmtpd -n -l 127.0.0.1:25 -c aiosmtpd.handlers.Mailbox /tmp/sbmail >/dev/null 2>&1 &)
 dotnet build tests/Tests.vbproj
 NUGET_DIR=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')
@@ -15,4 +15,5 @@ OUT=tests/bin/Debug/net48
 # land in the test output folder; HOME is a fresh folder for documents and Mono's registry.
 cp "$NUGET_DIR"/xunit.runner.console/2.9.3/tools/net472/* "$OUT/"
 export HOME=$(mktemp -d)
-MONO_IOMAP=all xvfb-run -a mono "$OUT/xunit.console.exe" "$OUT/Tests.dll" -noappdomain
+# Schedules are written and read as US English times (README: "Start").
+LANG=en_US.UTF-8 MONO_IOMAP=all xvfb-run -a mono "$OUT/xunit.console.exe" "$OUT/Tests.dll" -noappdomain

@@ -149,8 +149,11 @@ Public Class BackupTests
             Assert.Equal("SUCCESS", TaskValue(sTask, "RESULT"))
             Assert.NotEqual("", TaskValue(sTask, "LAST_RUN_TIME"))
             Dim sFirst As String = TaskValue(sTask, "LAST_BACKUP_FILE")
+            ' One archive per item, named after the item.
+            Assert.Equal("data.sbf", Path.GetFileName(sFirst))
             Assert.Equal("data/a.txt;data/b.txt", ArchiveNames(sFirst))
             UiThread.Run(Sub()
+                             Assert.EndsWith("Total Tasks : 1 , Finished : 1", Module1.startBackup.ToolStripStatusLabelBackupsInfo.Text)
                              ' The panel's View Log shows the task log; Clear finished drops the ended panel.
                              ctlPanel.btnViewLog.PerformClick()
                              Dim frmLog As loginfo = Application.OpenForms.OfType(Of loginfo).Last
@@ -166,6 +169,33 @@ Public Class BackupTests
             Assert.NotEqual(sFirst, sSecond)
             ' Only the changed file, stored under its path as DotNetZip names a lone file.
             Assert.Matches("^[^;]*/data/b\.txt$", ArchiveNames(sSecond))
+        Finally
+            CloseBackupWindow()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub RunSelectedTasks_AFailedDestinationDoesNotStopTheNext()
+        Dim sDir As String = MainWindowTests.NewTempDir()
+        Dim sData As String = MakeSource(sDir)
+        Dim sFailing As String = MainWindowTests.MakeTaskFile(sDir, "NoDest", sData & "*@!*", New String() {"BACKUP_TO=" & Path.Combine(sDir, "missing")})
+        Dim sTask As String = MainWindowTests.MakeTaskFile(sDir, "Second", sData & "*@!*", New String() {"BACKUP_TYPE=Full"})
+        Dim frm As Form1 = Nothing
+        Try
+            UiThread.Run(Sub()
+                             frm = MainWindowTests.MainForm()
+                             frm.ClearTaskToolStripMenuItem.PerformClick()
+                             Module1.AddExistingTask(sFailing, -1, False)
+                             Module1.AddExistingTask(sTask, -1, False)
+                             frm.lvTasks.Items(0).Selected = True
+                             frm.lvTasks.Items(1).Selected = True
+                             frm.RunTaskNowToolStripMenuItem.PerformClick()
+                         End Sub)
+            ' The failed check ends the first run before it starts (no result is written); the second runs.
+            Assert.True(UiThread.WaitFor(Function() Module1.startBackup.Panel1.Controls.OfType(Of BackupProcessControl).Count = 2 AndAlso
+                                                    Module1.startBackup.Panel1.Controls.OfType(Of BackupProcessControl).Last.BACKUP_STATE = BackupProcessControl.CURRENT_BACKUP_STATE.ENDED AndAlso
+                                                    Not frm.NotifyIcon1.Text.StartsWith("Executing : "), 60))
+            Assert.Equal("SUCCESS", TaskValue(sTask, "RESULT"))
         Finally
             CloseBackupWindow()
         End Try
@@ -234,8 +264,8 @@ Public Class BackupTests
                              frmRestore.btnStartStop.PerformClick()
                          End Sub)
             Assert.True(UiThread.WaitFor(Function() frmRestore.btnStartStop.Text = "Start", 60))
-            Assert.Equal("second file", File.ReadAllText(Path.Combine(sTarget, "ZipTask", "data", "b.txt")))
-            Assert.Equal("first file", File.ReadAllText(Path.Combine(sTarget, "ZipTask", "data", "a.txt")))
+            Assert.Equal("second file", File.ReadAllText(Path.Combine(sTarget, "data", "data", "b.txt")))
+            Assert.Equal("first file", File.ReadAllText(Path.Combine(sTarget, "data", "data", "a.txt")))
             Assert.Contains(Directory.GetFiles(Module1.RestoreLogPath, "restore_*.log"), Function(f) File.ReadAllText(f).Contains("Extracting : data/a.txt"))
 
             ' Restore Selected restores the picked item alone.
@@ -248,6 +278,17 @@ Public Class BackupTests
                          End Sub)
             Assert.True(UiThread.WaitFor(Function() frmRestore.lbInfo.Text = "Operation finished successfully!", 60))
             Assert.Equal({"a.txt"}, Directory.GetFiles(Path.Combine(sSelected, "data")).Select(Function(f) Path.GetFileName(f)))
+
+            ' Restore Selected of a folder writes its entries under their own folders.
+            Dim sFolder As String = Path.Combine(sDir, "folder")
+            UiThread.Run(Sub()
+                             frmRestore.TreeView1.SelectedNode = frmRestore.TreeView1.Nodes(0).Nodes(0)
+                             frmRestore.txtRestoreDir.Text = sFolder
+                             frmRestore.lbInfo.Text = ""
+                             frmRestore.btnRestoreSelected.PerformClick()
+                         End Sub)
+            Assert.True(UiThread.WaitFor(Function() frmRestore.lbInfo.Text = "Operation finished successfully!", 60))
+            Assert.Equal("second file", File.ReadAllText(Path.Combine(sFolder, "data", "b.txt")))
 
             ' Restore by history opens the archive of the date picked.
             UiThread.Run(Sub()

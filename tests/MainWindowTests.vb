@@ -76,18 +76,26 @@ Public Class MainWindowTests
                          Module1.AddExistingTask(sTask, -1, False)
                          Module1.EXPLORER_COL_SIZE = 123
                          Module1.RecentTasksMax = 7
+                         ' A restore log folder that can't be made (under a file) does not stop the start.
+                         Dim sRestoreLogPath As String = Module1.RestoreLogPath
+                         Module1.RestoreLogPath = Path.Combine(sTask, "logs")
                          ' Closing writes Settings.ini; the next start reads it back.
                          frm.Close()
                          frm.Dispose()
                          Module1.EXPLORER_COL_SIZE = 1
                          Module1.RecentTasksMax = 1
 
-                         frm = MainForm()
-                         Assert.Equal(123, Module1.EXPLORER_COL_SIZE)
-                         Assert.Equal(7, Module1.RecentTasksMax)
-                         Assert.Contains("StartTask;", TaskNames(frm))
-                         Assert.Same(frm.NotifyIcon1, Module1.NotifyIconObject)
-                         Assert.True(frm.TimerReloadTasks.Enabled)
+                         Try
+                             frm = MainForm()
+                             Assert.Equal(123, Module1.EXPLORER_COL_SIZE)
+                             Assert.Equal(7, Module1.RecentTasksMax)
+                             Assert.Contains("StartTask;", TaskNames(frm))
+                             Assert.Same(frm.NotifyIcon1, Module1.NotifyIconObject)
+                             Assert.True(frm.TimerReloadTasks.Enabled)
+                         Finally
+                             Module1.RestoreLogPath = sRestoreLogPath
+                             Module1.WriteSettings()
+                         End Try
                      End Sub)
     End Sub
 
@@ -146,6 +154,22 @@ Public Class MainWindowTests
                          GetType(Control).GetMethod("OnDragOver", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm.lvTasks, New Object() {e})
                          GetType(Control).GetMethod("OnDragDrop", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm.lvTasks, New Object() {e})
                          Assert.Equal("B;A;Dropped;", TaskNames(frm))
+                     End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub RefreshKeepsTheSelectionAndAddsNoRecentTask()
+        Dim sDir As String = NewTempDir()
+        UiThread.Run(Sub()
+                         Dim frm As Form1 = MainForm()
+                         frm.ClearTaskToolStripMenuItem.PerformClick()
+                         Module1.AddExistingTask(MakeTaskFile(sDir, "One"), -1, False)
+                         Module1.AddExistingTask(MakeTaskFile(sDir, "Two"), -1, False)
+                         SelectOnly(frm, 1)
+                         Dim sRecent As String = If(File.Exists(Module1.RecentTasks), File.ReadAllText(Module1.RecentTasks), "")
+                         frm.RefreshToolStripMenuItem.PerformClick()
+                         Assert.Equal({1}, frm.lvTasks.SelectedIndices.Cast(Of Integer))
+                         Assert.Equal(sRecent, If(File.Exists(Module1.RecentTasks), File.ReadAllText(Module1.RecentTasks), ""))
                      End Sub)
     End Sub
 

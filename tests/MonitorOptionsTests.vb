@@ -69,6 +69,8 @@ Public Class MonitorOptionsTests
         Assert.True(UiThread.WaitFor(Function() lv.Items.Count > 0, 5))
         UiThread.Run(Sub()
                          Assert.Equal("new.txt", lv.Items(0).SubItems(1).Text)
+                         ' A plain file gets its type, size and date.
+                         Assert.Equal("Archive", lv.Items(0).SubItems(2).Text)
                          Assert.Matches("^Data Monitoring : \d+ changes?$", frm.ToolStripStatusLabelCountItems.Text)
                          frm.ClearToolStripMenuItem.PerformClick()
                          Assert.Equal(0, lv.Items.Count)
@@ -144,6 +146,9 @@ Public Class MonitorOptionsTests
                              Dim frm As New options
                              frm.Show()
                              Assert.True(frm.GroupBox3.Visible)
+                             ' The window is reused: opened again, it lists the shipped EN and the test's XX once each.
+                             GetType(Form).GetMethod("OnLoad", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, New Object() {EventArgs.Empty})
+                             Assert.Equal({"EN", "XX"}, frm.cbLang.Items.Cast(Of String).OrderBy(Function(s) s))
                              frm.cbLang.SelectedItem = "XX"
                              frm.OK_Button.PerformClick()
                              Assert.Contains("SELECTED_LANG_CODE=XX", File.ReadAllText(Module1.SETTINGS_FILE))
@@ -154,7 +159,7 @@ Public Class MonitorOptionsTests
                              frm.Close()
                          Finally
                              Module1.SelectedLangCode = ""
-                             Directory.Delete(sLangDir, True)
+                             Directory.Delete(Path.Combine(sLangDir, "XX"), True)
                          End Try
                      End Sub)
     End Sub

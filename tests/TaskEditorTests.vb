@@ -106,6 +106,34 @@ Public Class TaskEditorTests
     End Sub
 
     <Fact>
+    Public Sub SaveRefusesAMissingDestinationOnItsOwnPage()
+        Dim sDir As String = MakeData()
+        UiThread.Run(Sub()
+                         MainWindowTests.MainForm()
+                         Dim exp As New Explorer1
+                         exp.Show()
+                         Try
+                             exp.txtTaskName.Text = "NoDest"
+                             exp.txtOutputFileFormat.Text = "NoDest"
+                             exp.txtBackupTo.Text = Path.Combine(sDir, "missing")
+                             ' "Selected Directory does not exists!" is answered.
+                             Dim tmr As New Timer With {.Interval = 100}
+                             AddHandler tmr.Tick, Sub()
+                                                      For Each frm As Form In Application.OpenForms.Cast(Of Form).ToArray
+                                                          If frm.GetType.Name = "MessageBoxForm" Then frm.Close()
+                                                      Next
+                                                  End Sub
+                             tmr.Start()
+                             exp.ToolStripButtonSaveTask.PerformClick()
+                             tmr.Dispose()
+                             Assert.Same(exp.TabPageTargetFolder, exp.TabControl1.SelectedTab)
+                         Finally
+                             exp.Dispose()
+                         End Try
+                     End Sub)
+    End Sub
+
+    <Fact>
     Public Sub EditTaskChangesOnlyTheEditedLineAndReloadsTheRow()
         Dim sDir As String = MakeData()
         Dim sItem As String = Path.Combine(sDir, "a.txt")

@@ -247,13 +247,13 @@ Public Class AutoWatch
                 sDirAttr = File.GetAttributes(e.FullPath).ToString
                 Dim dirInfo As DirectoryInfo
 
-                ' The type and size are filled only when the attribute text contains "Directory"
-                ' or "Archive". Otherwise they stay empty in the record.
+                ' The type and size are filled only when the attribute text contains "Directory",
+                ' "Archive" or "Normal". Otherwise they stay empty in the record.
                 If InStr(sDirAttr.ToUpper, "Directory".ToUpper) > 0 Then
                     watchedItem.sWatcherType = FileAttribute.Directory.ToString
                     dirInfo = New DirectoryInfo(e.FullPath)
                     watchedItem.sWatcherLastWrite = FormatDate(dirInfo.LastAccessTime.ToString)
-                ElseIf InStr(sDirAttr.ToUpper, "Archive".ToUpper) > 0 Then
+                ElseIf InStr(sDirAttr.ToUpper, "Archive".ToUpper) > 0 Or InStr(sDirAttr.ToUpper, "Normal".ToUpper) > 0 Then
                     watchedItem.sWatcherType = FileAttribute.Archive.ToString
                     Dim fileInfo As FileInfo
                     fileInfo = New FileInfo(e.FullPath)
@@ -309,7 +309,7 @@ Public Class AutoWatch
                     watchedItem.sWatcherType = FileAttribute.Directory.ToString
                     dirInfo = New DirectoryInfo(e.FullPath)
                     watchedItem.sWatcherLastWrite = FormatDate(dirInfo.LastAccessTime.ToString)
-                ElseIf InStr(sDirAttr.ToUpper, "Archive".ToUpper) > 0 Then
+                ElseIf InStr(sDirAttr.ToUpper, "Archive".ToUpper) > 0 Or InStr(sDirAttr.ToUpper, "Normal".ToUpper) > 0 Then
                     watchedItem.sWatcherType = FileAttribute.Archive.ToString
                     Dim fileInfo As FileInfo
                     fileInfo = New FileInfo(e.FullPath)

@@ -689,8 +689,8 @@ SKIP_BAD_SOURCE_FILE_NAME:
             RUNNING_TASK_LIST_INDEX = iTaskIndex
             InvokeMethod(New System.Windows.Forms.MethodInvoker(AddressOf RemoveRunningTaskFromArray), True)
             InvokeMethod(New System.Windows.Forms.MethodInvoker(AddressOf ReloadTasksListView), True)
-            InvokeMethod(New System.Windows.Forms.MethodInvoker(AddressOf SetBackupExecutionStatusBarInfo), True)
             _CURRENT_BACKUP_STATE = CURRENT_BACKUP_STATE.ENDED
+            InvokeMethod(New System.Windows.Forms.MethodInvoker(AddressOf SetBackupExecutionStatusBarInfo), True)
             SetNotifyInfo("Task : " & sTaskName & " Ended", "Task : " & sTaskName & " Ended")
 
             ' A shutdown is issued when there were no errors, or when there were errors but

@@ -561,6 +561,8 @@ Partial Public Class BackupProcessControl
                                 If bENABLE_LOG_FILE = True Then objLog.Write2LogFile("Compressing directory : " & sSourcePath)
 
                             Else
+                                sOutputFile = sTargetPath & "\" & sBaseFilePath & sCOMPRESSION_EXT
+
                                 lbInfo.Refresh()
                                 sLabelInfoMsg = "Creating file : " & sTargetPath & "\" & sBaseFilePath & sCOMPRESSION_EXT
                                 InvokeMethod(AddressOf UpdateLabelInfoMsg, True)

@@ -460,9 +460,8 @@ Partial Public Class Explorer1
             Return True
         ElseIf Trim(txtBackupTo.Text) <> "" AndAlso Not Directory.Exists(Trim(txtBackupTo.Text)) Then
             MsgBox("Selected Directory does not exists!", MsgBoxStyle.OkOnly, "ServerBackup")
-            ' Tab index 1 is the page holding the destination box. The user is taken there to
-            ' correct it.
-            TabControl1.SelectedTab = TabControl1.TabPages(1)
+            ' The user is taken to the page holding the destination box to correct it.
+            TabControl1.SelectedTab = TabPageTargetFolder
             txtBackupTo.Focus()
             Return False
         End If

@@ -17,8 +17,12 @@ Partial Public Class Form1
             Check30DayTrialPeriod(True)
             If ExitAppClicked Then Exit Sub
 
+            'a folder that can't be made does not stop the start
             For Each sDir As String In New String() {SaveTasksDir, SaveLogsDir, RestoreLogPath, XMLDirPath, DATFilesPaths}
-                IO.Directory.CreateDirectory(sDir)
+                Try
+                    IO.Directory.CreateDirectory(sDir)
+                Catch ex As Exception
+                End Try
             Next
             NotifyIconObject = NotifyIcon1
             ReadRecent()
@@ -37,7 +41,12 @@ Partial Public Class Form1
                 If My.Application.CommandLineArgs(0) = RUN_STARTUP_ITEMS Then
                     For Each sTask As String In Split(STARTUP_ITEMS, DELIMITER)
                         If Trim(sTask) <> "" AndAlso IO.File.Exists(Trim(sTask)) Then
-                            Dim iIndex As Integer = AddExistingTask(Trim(sTask), -1, False)
+                            'a task the last session reopened is run from its row, not added again
+                            Dim iIndex As Integer = -1
+                            For Each li As ListViewItem In lvTasks.Items
+                                If li.SubItems(COL_PATHNAME_NUM).Text.ToUpper = Trim(sTask).ToUpper Then iIndex = li.Index
+                            Next
+                            If iIndex = -1 Then iIndex = AddExistingTask(Trim(sTask), -1, False)
                             If iIndex > -1 Then RunBackupTask(iIndex)
                         End If
                     Next

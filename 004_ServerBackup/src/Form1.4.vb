@@ -837,8 +837,11 @@ Partial Public Class Form1
     '#########################################################################################################################
     'run, restore and view the log of tasks
     Private Sub RunTaskNowToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RunTaskNowToolStripMenuItem.Click, ToolStripButtonRunTaskNow.Click
-        For Each li As ListViewItem In lvTasks.SelectedItems
-            RunBackupTask(li.Index)
+        'a failed run reloads the list and empties the selection, so the indices are taken first
+        Dim arIndices(lvTasks.SelectedIndices.Count - 1) As Integer
+        lvTasks.SelectedIndices.CopyTo(arIndices, 0)
+        For Each iIndex As Integer In arIndices
+            RunBackupTask(iIndex)
         Next
     End Sub
     Private Sub RunAllNowToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RunAllNowToolStripMenuItem.Click, ToolStripButtonRunAllNow.Click

@@ -431,7 +431,9 @@ Partial Module Module1
             Form1.lvTasks.Items.Clear()
             Dim iInd As Integer = 0
             For Each sTmp As String In ar
-                AddExistingTask(sTmp, -1, True)
+                Dim iIndex As Integer = AddExistingTask(sTmp, -1, False)
+                'select again the rows that were selected before the reload
+                If iIndex > -1 AndAlso arSel.Contains(sTmp) Then Form1.lvTasks.Items(iIndex).Selected = True
             Next
 
             For Each row As ListViewItem In Form1.lvTasks.Items

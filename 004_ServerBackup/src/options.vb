@@ -25,6 +25,7 @@ Public Class options
         txtSendError2Email.Text = SendError2EmailAddresses
         ' The languages are the folders under Lang beside the exe, each with its <Form>.lng files.
         Dim sLangPath As String = Application.StartupPath & "\Lang"
+        cbLang.Items.Clear()
         If Directory.Exists(sLangPath) Then
             For Each sLangDir As String In Directory.GetDirectories(sLangPath)
                 cbLang.Items.Add(Path.GetFileName(sLangDir))

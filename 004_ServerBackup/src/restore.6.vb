@@ -122,9 +122,10 @@ Partial Public Class restore
                                     sRestoreDir = My.Computer.FileSystem.SpecialDirectories.Temp
                                     sCurExtractDir = sRestoreDir
                                 Else
-                                    sCurExtractDir = sRestoreDir & "\" & folder2Restore.Replace("/", "")
+                                    sCurExtractDir = sRestoreDir
                                 End If
-                                e.Extract(sRestoreDir & "\" & folder2Restore.Replace("/", ""), ExtractExistingFileAction.InvokeExtractProgressEvent)
+                                ' The entry name already carries its folders.
+                                e.Extract(sRestoreDir, ExtractExistingFileAction.InvokeExtractProgressEvent)
                             End If
                         End If
                     Next
