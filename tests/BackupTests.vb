@@ -365,6 +365,7 @@ Public Class BackupTests
         Try
             RunTaskNow(sTask)
             Assert.Equal("FAILED", TaskValue(sTask, "RESULT"))
+            UiThread.Run(Sub() Assert.EndsWith("Total Tasks : 1 , Finished : 1", Module1.startBackup.ToolStripStatusLabelBackupsInfo.Text))
             Assert.InRange(CDate(TaskValue(sTask, "NEXT_RUN")), Now, Now.AddMinutes(1))
             ' The scheduler's timer starts the task again in that minute.
             Assert.True(UiThread.WaitFor(Function() Module1.startBackup.Panel1.Controls.OfType(Of BackupProcessControl).Count = 2, 70))

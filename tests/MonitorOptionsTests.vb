@@ -49,7 +49,10 @@ Public Class MonitorOptionsTests
         Dim sDir As String = MainWindowTests.NewTempDir()
         Dim sWatched As String = Path.Combine(sDir, "watched")
         Directory.CreateDirectory(sWatched)
-        Dim sTask As String = MainWindowTests.MakeTaskFile(sDir, "Watched", sWatched & "*@!*")
+        ' A single file in the sources is watched too (Mono calls a plain file "Normal").
+        Dim sWatchedFile As String = Path.Combine(Directory.CreateDirectory(Path.Combine(sDir, "wfile")).FullName, "report.txt")
+        File.WriteAllText(sWatchedFile, "data")
+        Dim sTask As String = MainWindowTests.MakeTaskFile(sDir, "Watched", sWatchedFile & "*@!*" & sWatched & "*@!*")
         File.WriteAllText(sTask, File.ReadAllText(sTask).Replace("AUTOWATCH=False", "AUTOWATCH=True"))
         Dim frm As Form1 = Nothing
         Dim lv As ListView = Nothing
@@ -81,6 +84,8 @@ Public Class MonitorOptionsTests
                          GetType(ListView).GetMethod("OnColumnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(lv, New Object() {New ColumnClickEventArgs(1)})
                          Assert.StartsWith("/\ ", lv.Columns(1).Text)
                      End Sub)
+        File.AppendAllText(sWatchedFile, "more")
+        Assert.True(UiThread.WaitFor(Function() File.ReadAllText(sXMLFile).Contains("report.txt"), 10))
     End Sub
 
     <Fact>

@@ -180,13 +180,13 @@ Public Class AutoWatch
                         fsWatcher.Path = sWatchDirItem
                         fsWatcher.Filter = "*.*"
                         fsWatcher.IncludeSubdirectories = True
-                    ElseIf InStr(sDirAttr.ToUpper, "Archive".ToUpper) > 0 Then
+                    ElseIf InStr(sDirAttr.ToUpper, "Archive".ToUpper) > 0 Or InStr(sDirAttr.ToUpper, "Normal".ToUpper) > 0 Then
                         Dim sFileName As String
                         Dim sExtension As String
                         sFileName = Path.GetFileName(sWatchDirItem)
                         ' A single file is watched through its parent folder. For example,
                         ' "C:\Data\report.txt" gives Path "C:\Data".
-                        fsWatcher.Path = sWatchDirItem.Replace("\" & sFileName, "")
+                        fsWatcher.Path = sWatchDirItem.Replace(Path.DirectorySeparatorChar & sFileName, "")
                         sExtension = Trim(Path.GetExtension(sFileName))
                         If sExtension = "" Then
                             fsWatcher.Filter = "*.*"

@@ -598,9 +598,8 @@ SkipCopy:
             Else
                 IsBackupRunning = False
             End If
-            InvokeMethod(New MethodInvoker(AddressOf SetBackupExecutionStatusBarInfo), True)
-
             _CURRENT_BACKUP_STATE = CURRENT_BACKUP_STATE.ENDED
+            InvokeMethod(New MethodInvoker(AddressOf SetBackupExecutionStatusBarInfo), True)
 
             btnStartStop.Enabled = False
             btnCancel.Enabled = False
