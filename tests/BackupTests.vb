@@ -361,14 +361,15 @@ Public Class BackupTests
         Dim sDir As String = MainWindowTests.NewTempDir()
         MakeSource(sDir)
         Dim sTask As String = MainWindowTests.MakeTaskFile(sDir, "RetryTask", Path.Combine(sDir, "missing") & "*@!*",
-                                                          New String() {"RUN_TASK_AT=Run Daily at 10:00:00 AM*@!*", "RETRY=True", "RETRY_EVERY=1 Minutes"})
+                                                          New String() {"RUN_TASK_AT=Run Daily at 10:00:00 AM*@!*", "RETRY=True", "RETRY_EVERY=2 Minutes"})
         Try
             RunTaskNow(sTask)
             Assert.Equal("FAILED", TaskValue(sTask, "RESULT"))
             UiThread.Run(Sub() Assert.EndsWith("Total Tasks : 1 , Finished : 1", Module1.startBackup.ToolStripStatusLabelBackupsInfo.Text))
-            Assert.InRange(CDate(TaskValue(sTask, "NEXT_RUN")), Now, Now.AddMinutes(1))
-            ' The scheduler's timer starts the task again in that minute.
-            Assert.True(UiThread.WaitFor(Function() Module1.startBackup.Panel1.Controls.OfType(Of BackupProcessControl).Count = 2, 70))
+            Assert.InRange(CDate(TaskValue(sTask, "NEXT_RUN")), Now, Now.AddMinutes(2))
+            ' The scheduler's timer starts the task again in that minute, though the main window's
+            ' once-a-minute reload ticks before it.
+            Assert.True(UiThread.WaitFor(Function() Module1.startBackup.Panel1.Controls.OfType(Of BackupProcessControl).Count = 2, 130))
         Finally
             CloseBackupWindow()
         End Try

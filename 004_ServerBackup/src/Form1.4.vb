@@ -957,8 +957,10 @@ Partial Public Class Form1
         End If
     End Sub
     Private Sub TimerReloadTasks_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TimerReloadTasks.Tick
-        ' Next Run and Status are refreshed only while no backup runs.
-        If Not IsBackupRunning AndAlso RunningTasks.Count = 0 Then ReloadTasksListView()
+        ' Next Run and Status are refreshed only while no backup runs, and not while the last run
+        ' set a retry: a reload works a failed task's retry out again from the current minute, so
+        ' the retry would never come.
+        If Not IsBackupRunning AndAlso RunningTasks.Count = 0 AndAlso Not Retry Then ReloadTasksListView()
     End Sub
     Private Sub HelpToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpToolStripMenuItem1.Click
         HelpToolStripMenuItem1.ShowDropDown()
