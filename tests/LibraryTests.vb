@@ -67,6 +67,14 @@ Public Class LibraryTests
         Assert.Equal(2, alItems.Count)
         Assert.Equal("Label1=Hello", alItems(0))
         Assert.Equal("Button=OK", alItems(1))
+
+        ' Applied to the form: a text keeps its own "=", and a line without one is passed over.
+        File.WriteAllLines(Path.Combine(sDir, "TH", "Form2.lng"), New String() {"Label", "Label1=a=b"})
+        Dim lblTest As New Label With {.Name = "Label1"}
+        frmTest.Name = "Form2"
+        frmTest.Controls.Add(lblTest)
+        objLang.ApplyFormLang()
+        Assert.Equal("a=b", lblTest.Text)
     End Sub
 
     <Fact>

@@ -62,7 +62,8 @@ Public Class LangSelect
             If IsNothing(alLangList) = False AndAlso alLangList.Count > 0 Then
                 For Each item As String In alLangList
 
-                    itemName = Split(item, "=")
+                    itemName = Split(item, "=", 2)
+                    If itemName.Length < 2 Then Continue For
                     For Each frmControl As Windows.Forms.Control In _formName.Controls
 
                         ' Case-insensitive substring match: the key "Label" sets the text of every
