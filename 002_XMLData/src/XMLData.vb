@@ -84,6 +84,7 @@ Public Class XMLData
 
             End Using
         Catch ex As Exception
+            Throw
 
         End Try
     End Sub
@@ -168,6 +169,7 @@ Public Class XMLData
             myDoc.Save(sXMLFile)
             myDoc = Nothing
         Catch ex As Exception
+            Throw
 
         End Try
     End Sub
