@@ -32,18 +32,27 @@ Public Class RegistryDefaultIcon
 
             Dim rs As RegistryKey
             rs = Registry.ClassesRoot.OpenSubKey("." & type, False)
-            rs = Registry.ClassesRoot.OpenSubKey(rs.GetValue(""), False).OpenSubKey("DefaultIcon")
+            Dim progId As Object = rs.GetValue("")
+            rs.Close()
+            Dim rsType As RegistryKey = Registry.ClassesRoot.OpenSubKey(progId, False)
+            rs = rsType.OpenSubKey("DefaultIcon")
+            rsType.Close()
 
             If rs IsNot Nothing Then
                 ' The registry value is expected as "path,index" and splits at the first comma.
                 ' For "C:\x.dll,3" the comma is at 9, giving File "C:\x.dll" and index 3. Without
                 ' a comma, Mid gets a negative length and the catch returns the DefaultIconPath
                 ' icon.
-                File = Mid(rs.GetValue("").ToString(), 1, InStr(rs.GetValue("").ToString(), ",") - 1)
-                IconIndex = Mid(rs.GetValue("").ToString(), InStr(rs.GetValue("").ToString(), ",") + 1)
+                Try
+                    File = Mid(rs.GetValue("").ToString(), 1, InStr(rs.GetValue("").ToString(), ",") - 1)
+                    IconIndex = Mid(rs.GetValue("").ToString(), InStr(rs.GetValue("").ToString(), ",") + 1)
+                Finally
+                    rs.Close()
+                End Try
                 Dim sm As IntPtr = ExtractIcon(Process.GetCurrentProcess().Handle, File, IconIndex)
                 Dim objicon As Icon
-                objicon = Icon.FromHandle(sm)
+                objicon = CType(Icon.FromHandle(sm).Clone(), Icon)
+                DestroyIcon(sm)
                 Return objicon
             Else
                 Return New System.Drawing.Icon(_RegistryDefaultIcon)
@@ -61,8 +70,10 @@ Public Class RegistryDefaultIcon
     ''' </summary>
     Public Function GetIconNew(ByVal sExt As String) As Icon
         Try
-            Dim strPath As String = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey("." & sExt).GetValue("")
-            strPath = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey(strPath).OpenSubKey("DefaultIcon").GetValue("")
+            Dim strPath As String = ReadKeyValue(Microsoft.Win32.Registry.ClassesRoot, "." & sExt)
+            Using typeKey As RegistryKey = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey(strPath)
+                strPath = ReadKeyValue(typeKey, "DefaultIcon")
+            End Using
             Dim index As Integer
             If InStr(strPath, ",") <= 0 Then
                 If sExt.ToUpper() = "ZIP" Then
@@ -82,14 +93,16 @@ Public Class RegistryDefaultIcon
 
             Dim sm As IntPtr = ExtractIcon(IntPtr.Zero, strPath, index)
             Dim objicon As Icon
-            objicon = Icon.FromHandle(sm)
+            objicon = CType(Icon.FromHandle(sm).Clone(), Icon)
+            DestroyIcon(sm)
             Return objicon
         Catch
             Dim strPath As String = "Shell32.dll"
             Dim index As Integer = 0
             Dim sm As IntPtr = ExtractIcon(IntPtr.Zero, strPath, index)
             Dim objicon As Icon
-            objicon = Icon.FromHandle(sm)
+            objicon = CType(Icon.FromHandle(sm).Clone(), Icon)
+            DestroyIcon(sm)
             Return objicon
         End Try
 
@@ -108,8 +121,10 @@ Public Class RegistryDefaultIcon
         Dim IconIndex As Integer
         Dim File As String
         Try
-            File = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey(Ext).GetValue("")
-            File = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey(File).OpenSubKey("DefaultIcon").GetValue("")
+            File = ReadKeyValue(Microsoft.Win32.Registry.ClassesRoot, Ext)
+            Using typeKey As RegistryKey = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey(File)
+                File = ReadKeyValue(typeKey, "DefaultIcon")
+            End Using
             ' A value without a comma makes array(1) throw, so the Shell32.dll fallback is used.
             Dim array() As String = File.Split(CChar(","))
             IconIndex = CInt(array(1))
@@ -139,10 +154,10 @@ Public Class RegistryDefaultIcon
 
 #Region " Methods "
 
-    <DllImport("shell32.dll", CallingConvention:=CallingConvention.Cdecl)> _
+    <DllImport("shell32.dll", CallingConvention:=CallingConvention.StdCall)> _
     Private Shared Function ExtractIcon(ByVal hIcon As IntPtr, ByVal lpszExeFileName As String, ByVal nIconIndex As Integer) As IntPtr
     End Function
-    <DllImport("user32", CallingConvention:=CallingConvention.Cdecl)> _
+    <DllImport("user32", CallingConvention:=CallingConvention.StdCall)> _
     Private Shared Function DestroyIcon(ByVal hIcon As IntPtr) As Boolean
     End Function
 
@@ -156,6 +171,12 @@ Public Class RegistryDefaultIcon
     hbrFlickerFreeDraw As Integer, ByVal diFlags As Integer) As Integer
 
     Private Declare Function DestroyIcon Lib "user32" (ByVal hIcon As Integer) As Integer
+
+    Private Shared Function ReadKeyValue(ByVal parent As RegistryKey, ByVal name As String) As Object
+        Using key As RegistryKey = parent.OpenSubKey(name)
+            Return key.GetValue("")
+        End Using
+    End Function
 
     ' Takes a filepath to an exe or dll and returns an array of Icons.
     Public Function ExtractIcons(ByVal filePath As String, ByVal hInst As IntPtr) As Icon()
@@ -190,7 +211,8 @@ Public Class RegistryDefaultIcon
                     Dim ptr As New IntPtr(m_hIcons(iconIndex))
                     ' A zero handle leaves that entry of Icons as Nothing.
                     If Not ptr.Equals(IntPtr.Zero) Then
-                        Icons(iconIndex) = Icon.FromHandle(ptr)
+                        Icons(iconIndex) = CType(Icon.FromHandle(ptr).Clone(), Icon)
+                        DestroyIcon(ptr)
                     End If
                 Next
 
