@@ -561,7 +561,7 @@ Partial Public Class BackupProcessControl
             Next
 
             Dim iCnt As Integer = 0
-            Dim zip As ZipFile = New ZipFile(sLastArchive)
+            Using zip As ZipFile = New ZipFile(sLastArchive)
             Dim sItem As String
             Dim iCntVar As Integer
             Dim bFound As Boolean
@@ -595,6 +595,7 @@ Partial Public Class BackupProcessControl
                     iCnt += 1
                 End If
             Next
+            End Using
         Catch ex As Exception
         End Try
         Return sNewFiles
