@@ -169,6 +169,15 @@ Public Class BackupTests
             Assert.NotEqual(sFirst, sSecond)
             ' Only the changed file, stored under its path as DotNetZip names a lone file.
             Assert.Matches("^[^;]*/data/b\.txt$", ArchiveNames(sSecond))
+
+            ' A lone file as the source is found and compared with the record as well.
+            Dim sFileTask As String = MainWindowTests.MakeTaskFile(sDir, "IncFile", Path.Combine(sData, "a.txt") & "*@!*", New String() {"BACKUP_TYPE=Incremental", "COMPRESSION_EXT=.sbf"})
+            RunTaskNow(sFileTask)
+            Dim sFileFirst As String = TaskValue(sFileTask, "LAST_BACKUP_FILE")
+            File.WriteAllText(Path.Combine(sData, "a.txt"), "first file, changed")
+            RunTaskNow(sFileTask)
+            Assert.Equal("SUCCESS", TaskValue(sFileTask, "RESULT"))
+            Assert.NotEqual(sFileFirst, TaskValue(sFileTask, "LAST_BACKUP_FILE"))
         Finally
             CloseBackupWindow()
         End Try

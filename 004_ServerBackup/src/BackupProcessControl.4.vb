@@ -85,7 +85,7 @@ Partial Public Class BackupProcessControl
                 'from the last full backup start entry...
                 If sLastBackupType = "Differential" Then
 
-                    For i As Integer = 0 To arTempDirsAndFiles.Count
+                    For i As Integer = 0 To arTempDirsAndFiles.Count - 1
                         If arTempDirsAndFiles.Item(i).ToString.StartsWith("LAST_BACKUP_TYPE=Full,LAST_RUN=") Then
                             iLastBackupStartEntry = i
                             Exit For
@@ -161,6 +161,8 @@ Partial Public Class BackupProcessControl
     ''' entry, LAST_BACKUP_END, and a dashed line. FindNewFilesInDatArchive depends on this layout.
     ''' </summary>
     Private Sub UpdateBackedupDataFileInfo(ByVal sLastArchive As String)
+        Dim objFile As StreamWriter = Nothing
+        Dim objZipFile As ZipFile = Nothing
         Try
 
             Dim iFileNumber As Integer = 0
@@ -185,7 +187,7 @@ Partial Public Class BackupProcessControl
                 bAppendData = True
             End If
 
-            Dim objFile As New StreamWriter(sDatFilePath, bAppendData, System.Text.Encoding.UTF8)
+            objFile = New StreamWriter(sDatFilePath, bAppendData, System.Text.Encoding.UTF8)
 
             objFile.WriteLine("----------------------------------------------------------------------------")
 
@@ -193,13 +195,13 @@ Partial Public Class BackupProcessControl
             ' case-exact.
             objFile.WriteLine("LAST_BACKUP_TYPE=" + sLastBackupType + ",LAST_RUN=" + sLastRunValue)
 
-            Dim objZipFile As New ZipFile(sLastArchive)
+            objZipFile = New ZipFile(sLastArchive)
 
             iEntriesTotal = objZipFile.Entries.Count
 
             Dim entry As Ionic.Zip.ZipEntry
 
-            Do
+            Do While iFileNumber < objZipFile.EntryFileNames.Count
 
 
                 entry = objZipFile.Entries.ElementAtOrDefault(iFileNumber)
@@ -230,7 +232,7 @@ Partial Public Class BackupProcessControl
                 InvokeMethod(New MethodInvoker(AddressOf UpdateLabelInfoMsg), True)
 
 
-            Loop Until iFileNumber >= objZipFile.EntryFileNames.Count
+            Loop
 
 
             objZipFile.Dispose()
@@ -245,7 +247,24 @@ Partial Public Class BackupProcessControl
             objFile = Nothing
 
         Catch ex As Exception
+            If objZipFile IsNot Nothing Then objZipFile.Dispose()
+            If objFile IsNot Nothing Then objFile.Close()
 
+            Dim sErrorMsg As String = "ERROR : message=" + ex.Message + " , source=" + ex.Source
+
+            CallErrorReport(sErrorMsg, True)
+
+            arBackupErrors.Add(sErrorMsg + " FUNCTION : UpdateBackedupDataFileInfo")
+
+            If bENABLE_LOG_FILE = True Then
+                objLog.Write2LogFile(sErrorMsg)
+            End If
+
+            _BKP_RESULT = BACKUP_RESULT.FAILED
+            sLabelInfoMsg = "FAILED - " + sErrorMsg
+            InvokeMethod(New MethodInvoker(AddressOf UpdateLabelInfoMsg), True)
+
+            bBackupError = True
 
         End Try
 
@@ -257,9 +276,8 @@ Partial Public Class BackupProcessControl
 
         Try
 
-            ' Equality, not a flag test: the path is taken as a file only when Archive is its sole
-            ' attribute.
-            If System.IO.File.GetAttributes(sourcePath) = FileAttributes.Archive Then
+            ' Any existing file is taken as a file, whatever its attributes.
+            If System.IO.File.Exists(sourcePath) Then
                 arDirsAndFiles.Add(sourcePath)
             ElseIf Directory.Exists(sourcePath) Then
 
@@ -327,9 +345,9 @@ Partial Public Class BackupProcessControl
 
             Dim sEntry As String = ""
 
-            ' A flag test on the attribute text, so files with extra attributes such as ReadOnly
-            ' are still included.
-            If InStr(sAttr.ToUpper, "Archive".ToUpper) > 0 Then
+            ' Any existing file is included whatever its attributes, so files with extra
+            ' attributes such as ReadOnly are still included.
+            If System.IO.File.Exists(sourcePath) Then
 
                 Dim fileinfo As New System.IO.FileInfo(sourcePath)
 
@@ -337,7 +355,7 @@ Partial Public Class BackupProcessControl
                 ' "C:/Data/a.txt*@!*1024*@!*<date>", with "/" separators.
                 sEntry = sourcePath + "*@!*" + fileinfo.Length.ToString + "*@!*" + fileinfo.LastWriteTimeUtc.ToString
 
-                If arDirsAndFiles.Contains(sEntry) Then
+                If arDirsAndFiles.Contains(sEntry.Replace("\", "/")) Then
                 Else
                     arDirsAndFiles.Add(sEntry.Replace("\", "/"))
                 End If
@@ -355,7 +373,7 @@ Partial Public Class BackupProcessControl
 
                         sEntry = sFileName + "*@!*" + fileinfo.Length.ToString + "*@!*" + fileinfo.LastWriteTimeUtc.ToString
 
-                        If arDirsAndFiles.Contains(sEntry) Then
+                        If arDirsAndFiles.Contains(sEntry.Replace("\", "/")) Then
                         Else
                             arDirsAndFiles.Add(sEntry.Replace("\", "/"))
                         End If
@@ -365,7 +383,7 @@ Partial Public Class BackupProcessControl
                     'Copy all the sub-directories by recursively calling this same routine
                     For Each sDirName As String In Directory.GetDirectories(sourcePath)
 
-                        If arDirsAndFiles.Contains(sDirName + "/") Then
+                        If arDirsAndFiles.Contains(sDirName.Replace("\", "/") + "/") Then
                         Else
                             ' A trailing "/" marks a folder entry. FindNewFilesInDatArchive uses
                             ' it to tell folders from files.
@@ -460,8 +478,10 @@ Partial Public Class BackupProcessControl
                 If sourcefile_fi.LastWriteTimeUtc > targetfile_fi.LastWriteTimeUtc Then
 
                     ' Clearing attributes first lets Delete remove a read-only target.
-                    System.IO.File.SetAttributes(sTargetFile, FileAttributes.Normal)
-                    System.IO.File.Delete(sTargetFile)
+                    If System.IO.File.Exists(sTargetFile) Then
+                        System.IO.File.SetAttributes(sTargetFile, FileAttributes.Normal)
+                        System.IO.File.Delete(sTargetFile)
+                    End If
 
                     If bENABLE_LOG_FILE = True Then
                         objLog.Write2LogFile("Copying file : " + sTargetFile)
