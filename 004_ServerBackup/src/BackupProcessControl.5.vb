@@ -615,7 +615,7 @@ SKIP_BAD_SOURCE_NAME_2:
                     For x = 0 To arPaths.Length - 1
                         Dim s_path As String = arPaths(x)
                         If Trim(s_path) = "" Then GoTo SKIP_BAD_SOURCE_FILE_NAME
-                        If IO.File.GetAttributes(ItemName) = (FileAttributes.Hidden Or FileAttributes.System Or FileAttributes.Directory) Then GoTo SKIP_BAD_SOURCE_FILE_NAME
+                        If IO.File.GetAttributes(s_path) = (FileAttributes.Hidden Or FileAttributes.System Or FileAttributes.Directory) Then GoTo SKIP_BAD_SOURCE_FILE_NAME
                         ProgressBar2.Value = 0
                         sLabelInfoMsg = "Deleting : " & s_path : InvokeMethod(New System.Windows.Forms.MethodInvoker(AddressOf UpdateLabelInfoMsg), True)
                         DeleteSourceFiles(s_path)
