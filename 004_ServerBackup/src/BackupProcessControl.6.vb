@@ -54,9 +54,11 @@ Partial Public Class BackupProcessControl
             Dim sTempFolder As String = My.Computer.FileSystem.SpecialDirectories.Temp & "\" & "QuabeLix32"
             If Not IO.Directory.Exists(sTempFolder) Then IO.Directory.CreateDirectory(sTempFolder)
 
-            ' Only the file name is kept, so files with the same name from different folders share
-            ' one temp path.
-            sDestinationFile = sTempFolder & "\" & sDatafilename
+            ' Each copy gets its own subfolder, so files with the same name from different folders
+            ' do not share one temp path.
+            Dim sCopyFolder As String = sTempFolder & "\" & Guid.NewGuid().ToString("N")
+            IO.Directory.CreateDirectory(sCopyFolder)
+            sDestinationFile = sCopyFolder & "\" & sDatafilename
             ' Copied as kernel32 CopyFile with bFailIfExists did: an existing copy is kept.
             If Not IO.File.Exists(sDestinationFile) Then IO.File.Copy(sShadowLocation, sDestinationFile)
             'remove the snapshot in case CopyFile fails to do it's job
@@ -92,6 +94,8 @@ Partial Public Class BackupProcessControl
             End If
         Catch ex As Exception
             Dim sx As String = ex.Message
+            arBackupErrors.Add("ERROR : message=" & sx & " , file=" & sFile & " FUNCTION : ShadowFile")
+            If bENABLE_LOG_FILE AndAlso Not IsNothing(objLog) Then objLog.Write2LogFile("ERROR : message=" & sx & " , file=" & sFile & " FUNCTION : ShadowFile")
         End Try
         ' Only copy mode returns a path, and it returns that path even if no file was produced
         ' there. Backup mode and any failure return "".
@@ -345,11 +349,12 @@ SkipCopy:
             reqFTP.Method = WebRequestMethods.Ftp.GetDateTimestamp
             Dim response As System.Net.FtpWebResponse
             response = reqFTP.GetResponse
+            response.Close()
         Catch ex As WebException
             Dim response As FtpWebResponse = ex.Response
             ' Only a "file unavailable" reply means missing. A success or any other FTP status
             ' counts as existing.
-            If FtpStatusCode.ActionNotTakenFileUnavailable = response.StatusCode Then
+            If Not IsNothing(response) AndAlso FtpStatusCode.ActionNotTakenFileUnavailable = response.StatusCode Then
                 Return False
             End If
         End Try
@@ -363,6 +368,7 @@ SkipCopy:
             reqFTP.Credentials = New NetworkCredential(sFTPUsername, sFTPPassword)
             reqFTP.Method = WebRequestMethods.Ftp.DeleteFile
             Dim response As FtpWebResponse = reqFTP.GetResponse
+            response.Close()
         Catch ex As Exception
             Dim sMsg As String
             sMsg = "Failed to delete existing file from FTP Server. Filename : " & sFile & " - ERROR : " & ex.Message
@@ -395,6 +401,7 @@ SkipCopy:
 
         Catch ex As WebException
             Dim listDirectoryResponse As FtpWebResponse = ex.Response
+            If IsNothing(listDirectoryResponse) Then Return True
             ' Only a "file unavailable" reply means the folder is missing. Any other error status
             ' counts as existing.
             If listDirectoryResponse.StatusCode = FtpStatusCode.ActionNotTakenFileUnavailable Then
@@ -419,9 +426,10 @@ SkipCopy:
             reqFTP.Method = WebRequestMethods.Ftp.GetDateTimestamp
             Dim response As FtpWebResponse = reqFTP.GetResponse
             fileDate = response.LastModified
+            response.Close()
         Catch ex As WebException
             Dim response As FtpWebResponse = ex.Response
-            If FtpStatusCode.ActionNotTakenFileUnavailable = response.StatusCode Then
+            If Not IsNothing(response) AndAlso FtpStatusCode.ActionNotTakenFileUnavailable = response.StatusCode Then
                 Return DateTime.MinValue
             End If
         End Try
@@ -586,7 +594,7 @@ SkipCopy:
                 If _BKP_RESULT = BACKUP_RESULT.CANCELED Then
                     sErr = GetPathLastDirectoryName(sTaskFilename) & ": Operation canceled by the user."
                 End If
-                sBalloonText = sBalloonTitle
+                sBalloonText = sErr
                 SetNotifyInfo(sBalloonTitle, sBalloonText)
             End If
 
