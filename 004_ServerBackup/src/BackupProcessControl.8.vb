@@ -95,6 +95,7 @@ Partial Public Class BackupProcessControl
                         ' Shifts by the same factor so transferred bytes use the bar's scale. With
                         ' a factor of 2, 4,000,000,000 becomes 1,000,000,000.
                         Dim xferred As Int32 = (e.BytesTransferred >> Me._progress2MaxFactor)
+                        ProgressBar2.Value = xferred
                         Me.Update()
                     End If
                 End If
