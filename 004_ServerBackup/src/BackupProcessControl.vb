@@ -228,7 +228,7 @@ Partial Public Class BackupProcessControl
         Alias "CopyFile" _
         (ByVal lpExistingFileName As String, _
         ByVal lpNewFileName As String, _
-        ByVal bFailIfExists As Long) As Long
+        ByVal bFailIfExists As Integer) As Integer
 
 
     ''' <summary>
