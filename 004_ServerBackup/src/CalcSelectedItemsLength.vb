@@ -119,13 +119,14 @@ Public Class CalcSelectedItemsLength
                         iBytesCnt -= file.Length
                         iFolderFilesCnt -= 1
                     End If
-                    iFiles2Backup = iFolderFilesCnt
+                    iTotalSize += iBytesCnt
+                    iFiles2Backup += iFolderFilesCnt
                     InvokeMethod(AddressOf CtrlUpdate, True)
                 ElseIf System.IO.Directory.Exists(FileToCheckSize) Then
                     iCase = 2 ' It is aFolder
                     iFolderSize = CalcFilesBytesLength(FileToCheckSize)
-                    iTotalSize = iFolderSize
-                    iFiles2Backup = iFolderFilesCnt
+                    iTotalSize += iFolderSize
+                    iFiles2Backup += iFolderFilesCnt
                     InvokeMethod(AddressOf CtrlUpdate, True)
                 End If
                 ' Only the working counters are reset here. iFiles2Backup and iTotalSize keep the
@@ -158,7 +159,7 @@ Public Class CalcSelectedItemsLength
                         iFolderFilesCnt += 1
                     Else
                         ' Remove File
-                        iTotalSize -= file2size.Length
+                        iBytesCnt -= file2size.Length
                         iFolderFilesCnt -= 1
                     End If
                     InvokeMethod(AddressOf CtrlUpdate, True)
