@@ -424,10 +424,10 @@ Partial Public Class Explorer1
                 If FILE_EXISTS Then
                     If item.StartsWith("\\") = True Then
                         ' This needs a first root node in the tree. If no network node is found,
-                        ' the .Nodes access below throws and the remaining paths are not
-                        ' processed.
+                        ' the path is not ticked but is still recorded below.
                         Dim nnMY_NETWORK_PLACES As TreeNode = GetMyNetworkPlacesNode(tree(0).Nodes)
-                        Dim nnFileNetwork As TreeNode = FindInNetworkNodes(item, nnMY_NETWORK_PLACES, nnMY_NETWORK_PLACES.Nodes, True)
+                        Dim nnFileNetwork As TreeNode = Nothing
+                        If Not IsNothing(nnMY_NETWORK_PLACES) Then nnFileNetwork = FindInNetworkNodes(item, nnMY_NETWORK_PLACES, nnMY_NETWORK_PLACES.Nodes, True)
                         If Not IsNothing(nnFileNetwork) Then
                             nnFileNetwork.Checked = True
                             CheckUncheckParentNodes(True, nnFileNetwork)
