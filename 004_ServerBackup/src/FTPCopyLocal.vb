@@ -98,9 +98,9 @@ Public Class FTPCopyLocal
         If frmFTP.ShowDialog = Windows.Forms.DialogResult.OK Then
             sOldFTPInfo = String.Concat(sFTPServer, "*@!*", sFTPUsername, "*@!*", sFTPPassword)
             sNewFTPInfo = frmFTP.NewValues
-            ' The comparison ignores case, so an edit that changes only letter case keeps the old
-            ' values.
-            If sOldFTPInfo.ToUpper <> sNewFTPInfo.ToUpper Then
+            ' The comparison is case-sensitive, so an edit that changes only letter case is
+            ' applied.
+            If sOldFTPInfo <> sNewFTPInfo Then
                 ' NewValues must hold three fields joined by "*@!*". Fewer fields throw when they
                 ' are indexed.
                 sNewInfo = Split(sNewFTPInfo, "*@!*")
@@ -193,7 +193,8 @@ Public Class FTPCopyLocal
             Next
 
         Catch ex As Exception
-            ' On any failure the dialog stays open with no message shown.
+            ' On any failure the dialog stays open and the error is shown.
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "ServerBackup")
             EnableControls(True)
         End Try
     End Sub
@@ -213,14 +214,14 @@ Public Class FTPCopyLocal
             'If path does not exist, network will throw this exception
         Catch ex As Net.WebException
             ' A 550 reply (file unavailable) is the only answer read as "not a directory". Every
-            ' other FTP error status is treated as existing.
+            ' other error is passed on to the caller.
             Dim Response As Net.FtpWebResponse = DirectCast(ex.Response, Net.FtpWebResponse)
-            If Response.StatusCode = Net.FtpStatusCode.ActionNotTakenFileUnavailable Then
+            If Response IsNot Nothing AndAlso Response.StatusCode = Net.FtpStatusCode.ActionNotTakenFileUnavailable Then
                 Response.Close()
                 Return False
             Else
-                Response.Close()
-                Return True
+                If Response IsNot Nothing Then Response.Close()
+                Throw
             End If
         End Try
         Return True
