@@ -157,7 +157,6 @@ Partial Public Class Form1
             ' Form1 and hidden forms are left open.
             If Not System.Windows.Forms.Application.OpenForms(i).Name.ToUpper = "form1".ToUpper And System.Windows.Forms.Application.OpenForms(i).Visible = True Then
                 System.Windows.Forms.Application.OpenForms(i).Close()
-                i = i - 1
             Else
                 ' Stops once the only form still open is this one.
                 If System.Windows.Forms.Application.OpenForms.Count - 1 = 0 Then Exit Sub
@@ -410,7 +409,7 @@ Partial Public Class Form1
 
             ' Remove the old sort indicator.
             m_SortingColumn.Text = _
-                m_SortingColumn.Text.Substring(2)
+                m_SortingColumn.Text.Substring(3)
         End If
 
         ' Display the new sort order.
