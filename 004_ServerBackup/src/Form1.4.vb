@@ -165,7 +165,7 @@ Partial Public Class Form1
             If resOptions = DialogResult.OK Then
                 sCheck = sFTPServer & "*@!*" & sUsername & "*@!*" & sPassword
                 sNewValues = frm.NewValues
-                If sCheck.ToUpper = sNewValues.ToUpper Then
+                If sCheck = sNewValues Then
                 Else
                     ' NewValues must hold at least three "*@!*"-separated parts, because indexes 0
                     ' to 2 are read.
@@ -232,8 +232,8 @@ Partial Public Class Form1
                 sRestorePath = ""
                 Dim sArrData As String 'splits between restore date and AT chr's e.g. (file path)#@$@#(lst of directories on w/ @!#)
                 Dim arrKey() As String
-                Dim bRenameFile As Boolean
-                Dim bOverwriteFile As Boolean
+                Dim bRenameFile As Boolean = True
+                Dim bOverwriteFile As Boolean = False
                 For Each sArrData In arrData
                     If sArrData <> "" Then
                         Dim arrRoots() As String 'splits between restore date and AT chr's e.g. (file path)#@$@#(lst of directories on w/ @!#)
@@ -244,8 +244,6 @@ Partial Public Class Form1
                         sFileRoot = arrRoots(0)
                         arrKey = Split(arrRoots(1), "*@!*")
                         Dim sData As String 'holds each record of rootsubs to be evaluated and populated
-                        bRenameFile = True
-                        bOverwriteFile = False
                         For Each sData In arrKey
                             sData = Trim(sData)
                             If sData <> "" Then
@@ -387,7 +385,7 @@ Partial Public Class Form1
                                             'file is local
                                             'Need to create nodes for each directory and file for the root
                                             sAttrib = System.IO.File.GetAttributes(sData).ToString
-                                            If InStr(sAttrib.ToUpper, "Archive".ToUpper) > 0 Then
+                                            If InStr(sAttrib.ToUpper, "Archive".ToUpper) > 0 OrElse InStr(sAttrib.ToUpper, "Directory".ToUpper) = 0 Then
                                                 'process as a file
                                                 objRestore.PopulateTreeViewOtherFileTypes(sData)
                                             ElseIf InStr(sAttrib.ToUpper, "Directory".ToUpper) > 0 Then
@@ -417,9 +415,9 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Only a 550 reply (ActionNotTakenFileUnavailable) counts as missing. Success, or any other
-    ''' error reply, returns True. The server and name arguments are not used; only the URI and the
-    ''' credentials are.
+    ''' A 550 reply (ActionNotTakenFileUnavailable), or no reply at all, counts as missing.
+    ''' Success, or any other error reply, returns True. The server and name arguments are not used;
+    ''' only the URI and the credentials are.
     ''' </summary>
     Private Function FTPFileExists(ByVal fileUri As String, ByVal sFTPServerName As String, ByVal sFTPUsername As String, ByVal sFTPPassword As String) As Boolean
         'Create FTP Request.
@@ -434,6 +432,7 @@ Partial Public Class Form1
             response.Close()
         Catch ex As System.Net.WebException
             Dim response As System.Net.FtpWebResponse = ex.Response
+            If response Is Nothing Then Return False
 
             'Check if an Error was returned.
             If System.Net.FtpStatusCode.ActionNotTakenFileUnavailable = response.StatusCode Then
@@ -446,7 +445,7 @@ Partial Public Class Form1
 
     ''' <summary>
     ''' The same rule applies as in FTPFileExists: a directory listing that fails with 550 means
-    ''' absent, and anything else means present.
+    ''' absent, as does a failure with no reply at all; anything else means present.
     ''' </summary>
     Private Function FTPDirExists(ByVal sDir As String, ByVal sFTPServerName As String, ByVal sFTPUsername As String, ByVal sFTPPassword As String) As Boolean
         'another way to test the dir is by trying to create it - then bomb out if it already exists and just verify we are creating the "chk" dir
@@ -467,6 +466,7 @@ Partial Public Class Form1
             response.Close()
         Catch ex As System.Net.WebException
             Dim response As System.Net.FtpWebResponse = ex.Response
+            If response Is Nothing Then Return False
 
             'Check if an Error was returned.
             If System.Net.FtpStatusCode.ActionNotTakenFileUnavailable = response.StatusCode Then
@@ -789,6 +789,7 @@ Partial Public Class Form1
             sw.Close()
             sw = Nothing
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "ServerBackup")
         End Try
     End Sub
 
