@@ -109,7 +109,7 @@ Public Class ListWatch
     End Sub
     ''' <summary>
     ''' Set by StopLoading and checked once per non-empty record. StopLoading has already cleared
-    ''' the list and hidden the progress bar, so the loop only returns.
+    ''' the list and hidden the progress bar, so the loop only ends the update and returns.
     ''' </summary>
     Private bStop As Boolean = False
     Public Sub AddListViewWatcherData()
@@ -127,15 +127,18 @@ Public Class ListWatch
                 ' Paired with EndUpdate after the loop, so repainting is suspended while rows are
                 ' added in bulk.
                 InvokeMethod(AddressOf ListViewBeginUpdateInit, True)
-                ' The list is cleared on every load, including one that starts from a later line.
-                InvokeMethod(AddressOf ListViewClear, True)
+                ' The list is cleared on every load, except one that starts from a later line.
+                If iAddFromLine = 0 Then InvokeMethod(AddressOf ListViewClear, True)
                 If iAddFromLine > 0 Then
-                    iProgressMax = iAddFromLine
+                    iProgressMax = myXMLData.Length - iAddFromLine
                     InvokeMethod(AddressOf ProgressInit, True)
                     For i As Integer = iAddFromLine To myXMLData.Length - 1
                         Dim sline As String = Trim(myXMLData(i))
                         If sline = "" Then Continue For
-                        If bStop = True Then Exit Sub
+                        If bStop = True Then
+                            InvokeMethod(AddressOf ListViewEndUpdateInit, True)
+                            Exit Sub
+                        End If
                         ' Records for which ListViewContainsItem returns True are not added again
                         ' but still advance the progress bar.
                         If Not ListViewContainsItem(objListView, sGuid, sline) Then
@@ -153,7 +156,10 @@ Public Class ListWatch
                     For Each sline As String In myXMLData
                         Dim sLineTrimmed As String = Trim(sline)
                         If sLineTrimmed = "" Then Continue For
-                        If bStop = True Then Exit Sub
+                        If bStop = True Then
+                            InvokeMethod(AddressOf ListViewEndUpdateInit, True)
+                            Exit Sub
+                        End If
                         If Not ListViewContainsItem(objListView, sGuid, sLineTrimmed) Then
                             sLineAdd = sLineTrimmed
                             InvokeMethod(AddressOf AddData2ListViewWatch, True)
