@@ -44,8 +44,8 @@ Partial Module Module1
         Catch ex As Exception
 
         End Try
-        ' A failure during the check counts as valid input.
-        Return True
+        ' A failure during the check counts as invalid input.
+        Return False
     End Function
 
     Public WriteOnly Property ThreadErrorReportMsg() As String
@@ -61,8 +61,8 @@ Partial Module Module1
     End Property
 
     Public Sub CallErrorReport(ByVal sErrorMsg As String, Optional bShowDialog As Boolean = True)
-        ' These module fields are read only when the thread runs. A second call before that
-        ' replaces the message and flag of the first.
+        ' The thread receives copies of these module fields taken when it is created, so a
+        ' second call does not replace the message and flag of the first.
         sTrdErrorReportMsg = sErrorMsg
         bTrdErrorReportShowDialog = bShowDialog
         InitThreadErrorReport()
@@ -70,7 +70,9 @@ Partial Module Module1
 
     Private Sub InitThreadErrorReport()
         Try
-            trdErrorReport = New System.Threading.Thread(AddressOf ThreadErrorReport)
+            Dim sMsg As String = sTrdErrorReportMsg
+            Dim bShow As Boolean = bTrdErrorReportShowDialog
+            trdErrorReport = New System.Threading.Thread(New System.Threading.ThreadStart(Sub() SendMailErrorReport(sMsg, bShow)))
             ' As a background thread it does not keep the process alive, so a report still being
             ' sent is cut off when the application exits.
             trdErrorReport.IsBackground = True
@@ -79,10 +81,6 @@ Partial Module Module1
         Catch ex As Exception
             Dim sEx As String = "ERROR: message=" & ex.Message & " , source=" & ex.Source
         End Try
-    End Sub
-
-    Private Sub ThreadErrorReport()
-        SendMailErrorReport(sTrdErrorReportMsg, bTrdErrorReportShowDialog)
     End Sub
 
     Public Sub SendMailErrorReport(ByVal sErrorMsg As String, Optional ByVal bShow As Boolean = True)
@@ -110,6 +108,7 @@ Partial Module Module1
         errorreport.ErrorMsg = sTrdErrorReportMsg
         errorreport.BringToFront()
         errorreport.ShowDialog()
+        errorreport.Dispose()
     End Sub
 
     Public Function IsInternetConnectionAvailable() As Boolean
@@ -248,8 +247,8 @@ Partial Module Module1
     End Sub
     Private Function ExistsValueInArrayList(ByVal ar As Collections.ArrayList, ByVal sValue As String) As Boolean
         For Each sDetails As String In ar
-            ' The match is a substring test within each line, not an equality test.
-            If InStr(sDetails, sValue) > 0 Then
+            ' The text after the first = in each line must equal the whole value.
+            If Mid(sDetails, InStr(sDetails, "=") + 1) = sValue Then
                 Return True
             End If
         Next
@@ -315,9 +314,12 @@ Partial Module Module1
                                         sLogFilename = fsInfo.FullName
                                         ' The read-only attribute is cleared first, because
                                         ' File.Delete fails on read-only files.
-                                        SetAttr(sLogFilename, vbNormal)
-                                        System.IO.File.Delete(sLogFilename)
-                                        SetNotifyInfo("Deleting log files...", "Deleting log files...")
+                                        Try
+                                            SetAttr(sLogFilename, vbNormal)
+                                            System.IO.File.Delete(sLogFilename)
+                                            SetNotifyInfo("Deleting log files...", "Deleting log files...")
+                                        Catch exDel As Exception
+                                        End Try
                                     End If
 
                                 Next
@@ -379,10 +381,11 @@ Partial Module Module1
             request.Method = System.Net.WebRequestMethods.Ftp.UploadFile
             Dim b() As Byte = System.IO.File.ReadAllBytes(specifiedFTPFile)
 
-            Dim s As IO.Stream = request.GetRequestStream()
-            s.Write(b, 0, b.Length)
-            s.Close()
-            s.Dispose()
+            Using s As IO.Stream = request.GetRequestStream()
+                s.Write(b, 0, b.Length)
+                s.Close()
+                s.Dispose()
+            End Using
 
             'delete after uploaded
             System.IO.File.Delete(specifiedFTPFile)
@@ -396,6 +399,7 @@ Partial Module Module1
                 request.Credentials = New Net.NetworkCredential(sUsername, sPassword)
             End If
             Dim response As System.Net.FtpWebResponse = DirectCast(request.GetResponse(), System.Net.FtpWebResponse)
+            response.Close()
 
             ' True is set only after both the upload and the delete on the server succeed. Any
             ' exception returns False.
