@@ -64,10 +64,11 @@ Partial Module Module1
                                         End While
                                         Dim checkdatToCompare As DateTime = datToCompare
                                         checkdatToCompare = checkdatToCompare.AddHours(arrDay(7))
-                                        ' One more step is added only if it stays on the same day.
+                                        ' One more step is added only if the time is not yet ahead
+                                        ' of now and the step stays on the same day.
                                         ' For example, at 23:00 with every 2 hours, the next step
                                         ' would be 01:00 the following day, so 23:00 is kept.
-                                        If datToCompare.Day = checkdatToCompare.Day Then
+                                        If datToCompare.Day = checkdatToCompare.Day AndAlso DateDiff(DateInterval.Second, datToCompare, Now) >= 0 Then
                                             datToCompare = datToCompare.AddHours(arrDay(7))
                                         End If
                                     ElseIf arrDay(8).ToUpper = "Minutes".ToUpper Then
@@ -92,10 +93,11 @@ Partial Module Module1
                                     ElseIf arrDay(8).ToUpper = "Minutes".ToUpper Then
                                         If DateDiff(DateInterval.Minute, datToCompare, Now) >= 0 Then
                                             Dim checkdatToCompare As DateTime = datToCompare
-                                            checkdatToCompare = checkdatToCompare.AddMinutes(arrDay(7))
-                                            If datToCompare.Day = checkdatToCompare.Day Then
-                                                datToCompare = datToCompare.AddMinutes(arrDay(7))
-                                            End If
+                                            Do
+                                                checkdatToCompare = datToCompare.AddMinutes(arrDay(7))
+                                                If datToCompare.Day <> checkdatToCompare.Day Then Exit Do
+                                                datToCompare = checkdatToCompare
+                                            Loop While DateDiff(DateInterval.Second, datToCompare, Now) >= 0
                                         End If
                                     End If
                                 End If
@@ -278,10 +280,11 @@ Partial Module Module1
                                         End If
                                     ElseIf arrDay(9).ToUpper = "Minutes".ToUpper Then
                                         Dim checkdatToCompare As DateTime = datToCompare
-                                        checkdatToCompare = checkdatToCompare.AddMinutes(arrDay(8))
-                                        If datToCompare.Day = checkdatToCompare.Day Then
-                                            datToCompare = datToCompare.AddMinutes(arrDay(8))
-                                        End If
+                                        Do
+                                            checkdatToCompare = datToCompare.AddMinutes(arrDay(8))
+                                            If datToCompare.Day <> checkdatToCompare.Day Then Exit Do
+                                            datToCompare = checkdatToCompare
+                                        Loop While DateDiff(DateInterval.Second, datToCompare, Now) >= 0
                                     End If
                                 End If
                                 ' With a repeat clause the weekday names start at token 11, and
@@ -311,9 +314,8 @@ Partial Module Module1
                         Dim timesetting As DateTime = CDate(strdate)
                         Dim thedate As String = arrDay(4)
                         ' Token 4 is the day of the month, placed in the current month. A day the
-                        ' current month lacks makes the constructor throw, and the call returns
-                        ' "".
-                        Dim datemonthfor As DateTime = New DateTime(Now.Year, Now.Month, CInt(thedate))
+                        ' current month lacks is taken as its last day.
+                        Dim datemonthfor As DateTime = New DateTime(Now.Year, Now.Month, Min(CInt(thedate), DateTime.DaysInMonth(Now.Year, Now.Month)))
 
                         'Add the day for and the time to get the date
                         Dim datToCompare As DateTime = CDate(datemonthfor.ToShortDateString & " " & timesetting.ToString("hh:mm tt"))
@@ -337,7 +339,7 @@ Partial Module Module1
                             End If
 
                             'get right month next only
-                            If DateDiff(DateInterval.Second, Now, datToCompare) < 0 Then
+                            If DateDiff(DateInterval.Second, Now, datToCompare) < 0 AndAlso Not (InStr(item.ToUpper, "repeat every".ToUpper) > 0 AndAlso Now.Date = datToCompare.Date) Then
                                 Do
                                     datToCompare = datToCompare.AddMonths(1)
                                 Loop While DateDiff(DateInterval.Month, datToCompare, Now) > 0
