@@ -33,15 +33,14 @@ Private Function ShortDates(ByVal arDates As ArrayList) As ArrayList
         ElseIf System.Text.RegularExpressions.Regex.Matches(sShortTimePattern, "t").Count = 0 Then
             sShortTimePattern += " tt"
         End If
-        ' The list is changed in place as well as returned; an entry CDate cannot parse ends the
-        ' work through the catch, leaving the list partly converted.
+        ' The list is changed in place as well as returned; an entry CDate cannot parse raises the
+        ' error to the caller, leaving the list partly converted.
         For i = 0 To arDates.Count - 1
             sDate = CStr(arDates(i))
-            sDate = CDate(sDate).ToString(sShortDatePattern + " " + sShortTimePattern)
+            sDate = CDate(sDate).ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture)
             arDates(i) = sDate
         Next
-        ' Sorts the padded strings as text, not as dates, so the order follows the pattern's field
-        ' order.
+        ' Sorts the year-first 24-hour strings as text, which matches chronological order.
         arDates.Sort()
 
         ' Second pass reformats the sorted entries with the culture's own unpadded patterns for
@@ -54,7 +53,7 @@ Private Function ShortDates(ByVal arDates As ArrayList) As ArrayList
             arDates(i) = sDate
         Next
     Catch ex As Exception
-
+        Throw
     End Try
 
     Return arDates
@@ -239,8 +238,8 @@ Public Function RenameNewFile(ByVal sFile2Rename As String) As String
     Return sFn
 End Function
 ''' <summary>
-''' Only a 550 reply (ActionNotTakenFileUnavailable) counts as absent; any other reply counts as
-''' existing, so the naming loop moves on to the next number rather than reusing a name.
+''' Only a 550 reply (ActionNotTakenFileUnavailable) counts as absent; a success counts as existing,
+''' and any other error is passed to the caller.
 ''' </summary>
 Private Function FTPFileExists(ByVal fileUri As String, ByVal sFTPUsername As String, ByVal sFTPPassword As String) As Boolean
     Try
@@ -250,11 +249,15 @@ Private Function FTPFileExists(ByVal fileUri As String, ByVal sFTPUsername As St
         ' Asked by its time (MDTM), not its size: a server in ASCII mode refuses SIZE.
         request.Method = WebRequestMethods.Ftp.GetDateTimestamp
         Dim response As FtpWebResponse = DirectCast(request.GetResponse, FtpWebResponse)
+        response.Close()
     Catch ex As WebException
         Dim response As FtpWebResponse = DirectCast(ex.Response, FtpWebResponse)
         If FtpStatusCode.ActionNotTakenFileUnavailable = response.StatusCode Then
+            response.Close()
             Return False
         End If
+        response.Close()
+        Throw
     End Try
     Return True
 End Function
@@ -319,8 +322,8 @@ Public Function MakeScheduleDatesAcceptedFormat(ByVal sSchedules As String()) As
     Dim i As Integer = 1
     For Each sdate As String In sSchedules
         If sdate = "" Then Continue For
+        If i > 1 Then sFinalString += " , "
         sFinalString += CStr(i) + ". " + sdate
-        If i < sSchedules.Length Then sFinalString += " , "
         i += 1
     Next
     Return sFinalString
@@ -330,11 +333,12 @@ End Function
 ''' Given a file name, loads only that file and never shows the dialog; a missing file does nothing.
 ''' </summary>
 Public Sub OpenTaskList(Optional ByVal selectedFile As String = "")
-    ' Any exception abandons the remaining files silently; tasks already added stay in the view.
+    ' Any exception abandons the remaining files and is reported; tasks already added stay in
+    ' the view.
+    Dim sr As StreamReader = Nothing
     Try
         Dim arFiles() As String
         Dim sFiles As String
-        Dim sr As StreamReader
         If Trim(selectedFile) <> "" Then
             If File.Exists(selectedFile) Then
                 sr = New StreamReader(selectedFile)
@@ -387,7 +391,8 @@ Public Sub OpenTaskList(Optional ByVal selectedFile As String = "")
             Next
         End If
     Catch ex As Exception
-
+        If sr IsNot Nothing Then sr.Close()
+        MessageBox.Show(ex.Message)
     End Try
 End Sub
 
