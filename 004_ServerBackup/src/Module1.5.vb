@@ -14,6 +14,7 @@ Partial Module Module1
     ''' </summary>
     Public Function AddExistingTask(ByVal selectedFile As String, Optional ByVal iEditTaskIndex As Integer = -1, Optional ByVal bAddRecent As Boolean = True) As Integer
         Dim iReturnIndex As Integer = -1
+        Dim sr As StreamReader = Nothing
         Try
             ' Every value starts with a default used when its key is absent from the file, e.g.
             ' ".zip" for COMPRESSION_EXT, "Normal" priority and True for
@@ -83,7 +84,7 @@ Partial Module Module1
             Dim sFirstBackupFile As String = ""
 
             Dim z As New Security
-            Dim sr As New StreamReader(selectedFile)
+            sr = New StreamReader(selectedFile)
             Dim sLine As String
             Dim sTitle As String
             ' Do ... Loop Until runs the body once even for an empty file. ReadLine then returns
@@ -452,6 +453,8 @@ Partial Module Module1
             End If
 
         Catch ex As Exception
+        Finally
+            If sr IsNot Nothing Then sr.Dispose()
         End Try
         Return iReturnIndex
     End Function
