@@ -52,9 +52,11 @@ Public Class Schedules
                 bResult = True
                 If l > 0 Then
                     For Each item In ar
+                        Dim bFound As Boolean = False
                         For j = 1 To sAr.GetUpperBound(1)
-                            If sAr(i, j) <> item Then iCount += 1
+                            If sAr(i, j) = item Then bFound = True
                         Next
+                        If Not bFound Then iCount += 1
                     Next
                 End If
             End If
@@ -125,6 +127,7 @@ Public Class Schedules
     End Sub
     Public Sub Clear()
         Dim i, j As Integer
+        iIndex = 0
         For i = 0 To sAr.GetUpperBound(0)
             sAr(i, 0) = ""
             For j = 1 To sAr.GetUpperBound(1)
