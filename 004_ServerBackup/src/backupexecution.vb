@@ -44,8 +44,13 @@ Public Class backupexecution
     Private Sub backupexecution_FormClosing(sender As System.Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' The size is saved before any teardown, while the form still has its on-screen
         ' dimensions.
-        BACKUP_PROCESS_WIDTH = Me.Width
-        BACKUP_PROCESS_HEIGHT = Me.Height
+        If Me.WindowState = FormWindowState.Minimized Then
+            BACKUP_PROCESS_WIDTH = Me.RestoreBounds.Width
+            BACKUP_PROCESS_HEIGHT = Me.RestoreBounds.Height
+        Else
+            BACKUP_PROCESS_WIDTH = Me.Width
+            BACKUP_PROCESS_HEIGHT = Me.Height
+        End If
         ' Running jobs are cancelled before RunningTasks and the shared indexes are cleared below.
         EndWorks(e)
         RunningTasks.Clear()
@@ -210,7 +215,8 @@ Public Class backupexecution
             backupexecution_Resize(Me, Nothing)
             SetBackupExecutionStatusBarInfo()
         Catch ex As Exception
-
+            If Not Panel1.Controls.Contains(pb) Then Panel1.Controls.Add(pb)
+            MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
@@ -257,7 +263,8 @@ Public Class backupexecution
             backupexecution_Resize(Me, Nothing)
             SetBackupExecutionStatusBarInfo()
         Catch ex As Exception
-
+            If Not Panel1.Controls.Contains(pb) Then Panel1.Controls.Add(pb)
+            MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
