@@ -46,7 +46,7 @@ Public Class clsListviewSorter
             ' Numbers are tried first, then dates, then text, and both values must match the type.
             ' "10" sorts after "9" here, though as text it would come first.
             If IsNumeric(string_x) And IsNumeric(string_y) Then
-                Return Val(string_x).CompareTo(Val(string_y))
+                Return CDbl(string_x).CompareTo(CDbl(string_y))
             ElseIf IsDate(string_x) And IsDate(string_y) Then
                 Return DateTime.Parse(string_x).CompareTo(DateTime.Parse(string_y))
             Else
@@ -55,7 +55,7 @@ Public Class clsListviewSorter
         Else
             ' Descending order swaps the arguments instead of negating the result.
             If IsNumeric(string_x) And IsNumeric(string_y) Then
-                Return Val(string_y).CompareTo(Val(string_x))
+                Return CDbl(string_y).CompareTo(CDbl(string_x))
             ElseIf IsDate(string_x) And IsDate(string_y) Then
                 Return DateTime.Parse(string_y).CompareTo(DateTime.Parse(string_x))
             Else
