@@ -23,6 +23,7 @@ Public Class dirinfo
     Private Const SHGFI_ICON As Integer = &H100
     Private Const SHGFI_SMALLICON As Integer = &H1
     Private Const SHGFI_LARGEICON As Integer = &H0
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
     ''' <summary>
     ''' Must be set before the form loads, because Load reads it to fill the list.
     ''' </summary>
@@ -111,10 +112,9 @@ Public Class dirinfo
 
 
         Dim iTotalItems As Integer = foldersInDirectory.Count + filesInDirectory.Count
-        iTotalItems = filesInDirectory.Count
         Dim i As Integer
-        ' The list is filled only when the folder holds at least one file; otherwise it is
-        ' cleared.
+        ' The list is filled only when the folder holds at least one file or folder; otherwise it
+        ' is cleared.
         If iTotalItems > 0 Then
             foldersInDirectory.Sort()
             filesInDirectory.Sort()
@@ -147,10 +147,10 @@ Public Class dirinfo
                         f = New System.IO.FileInfo(pathName & "\" & item)
 
 
-                    ' GetAttr returns combined flags, so the size is shown only when the
-                    ' attributes equal exactly System or exactly Archive. For example, 5000 bytes
-                    ' shows "5 KB", and 1024 bytes shows "1024 Bytes".
-                    If Not isDrive And GetAttr(pathName & "\" & item) = FileAttribute.System And Not GetAttr(pathName & "\" & item) = FileAttribute.Directory Then
+                    ' GetAttr returns combined flags, so the size is shown for every entry
+                    ' without the Directory flag. For example, 5000 bytes shows "5 KB", and 1024
+                    ' bytes shows "1024 Bytes".
+                    If Not isDrive And (GetAttr(pathName & "\" & item) And FileAttribute.Directory) = 0 Then
                         If f.Length > 1024 Then
                             .SubItems.Add(Format(f.Length / 1024, "#,### KB"))
                         Else
@@ -236,15 +236,20 @@ Public Class dirinfo
             Dim s As String = path
             ' Collapses the doubled separator produced when pathName is a root, so "C:\\a.txt"
             ' becomes "C:\a.txt".
-            s = s.Replace("\\", "\")
+            s = s.Substring(0, 2) & s.Substring(2).Replace("\\", "\")
             ' For "C:\dir\a.txt", y is 6 and g is 6, so the name is Substring(7, 5), which gives
             ' "a.txt".
             Dim y As Integer = s.LastIndexOf("\")
             Dim g As Integer = s.Length - y
             file = s.Substring(y + 1, g - 1)
             ret = SHGetFileInfo(s, 0, shinfo, System.Runtime.InteropServices.Marshal.SizeOf(shinfo), SHGFI_ICON Or SHGFI_SMALLICON)
+            If Not shinfo.hIcon.Equals(IntPtr.Zero) Then
+                DestroyIcon(shinfo.hIcon)
+            End If
             Dim iStandardFile As Image
-            iStandardFile = System.Drawing.Icon.ExtractAssociatedIcon(s).ToBitmap
+            Dim icoAssoc As System.Drawing.Icon = System.Drawing.Icon.ExtractAssociatedIcon(s)
+            iStandardFile = icoAssoc.ToBitmap
+            icoAssoc.Dispose()
             ImageListSmall.Images.Add(iStandardFile)
             lvInfo.Items.Item(iItem).ImageIndex = ImageListSmall.Images.Count - 1
 
