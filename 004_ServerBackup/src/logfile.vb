@@ -49,6 +49,11 @@ Public Class logfile
             sw = Nothing
         Catch ex As Exception
 
+        Finally
+            If sw IsNot Nothing Then
+                sw.Close()
+                sw = Nothing
+            End If
         End Try
     End Sub
 End Class
