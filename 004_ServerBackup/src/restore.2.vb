@@ -101,14 +101,14 @@ Partial Public Class restore
                     txtRestoreDir.Text = sInitialDir
                 End If
             End If
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, Me.Text)
+        Finally
             cbProcessPriority.Text = "Normal"
             btnViewLog.Enabled = False
             btnCancel.Enabled = False
 
             FadeIn(Me)
-
-        Catch ex As Exception
-
         End Try
     End Sub
 
