@@ -77,6 +77,7 @@ Partial Public Class restore
         Catch ex As Exception
             Dim sMsg As String
             sMsg = "ERROR: message=" & ex.Message & " , source=" & ex.Source
+            MsgBox(sMsg, MsgBoxStyle.OkOnly, "ServerBackup")
         End Try
     End Sub
 
@@ -193,7 +194,8 @@ Partial Public Class restore
                 End If
             Next
         Catch ex As Exception
-
+            If Not IsNothing(objlog) Then objlog.Write2LogFile("Error: " & ex.Message)
+            MsgBox("Error : " & ex.Message, MsgBoxStyle.OkOnly, "ServerBackup")
         End Try
 
         InvokeMethod(AddressOf ResetUI, True)
@@ -229,7 +231,6 @@ Partial Public Class restore
     Private Sub EnableControls()
 
         txtRestoreDir.Focus()
-        FolderBrowserDialog1.ShowDialog()
         btnRestoreCompressedFile.Enabled = True
         btnCleaList.Enabled = True
         btnCancel.Enabled = False
