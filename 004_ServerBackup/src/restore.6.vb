@@ -93,10 +93,11 @@ Partial Public Class restore
                     For Each e As ZipEntry In zip
                         If (e.FileName = folder2Restore) Then
                             sCurExtractDir = sRestoreDir
-                            ' The existing file is kept. The entry goes to the temp folder and
-                            ' "tempdir*@!*entryname" is queued once for MoveAndRenameNewFiles,
-                            ' which moves it beside the existing file under a new name.
-                            If System.IO.File.Exists(sCurExtractDir & "\" & e.FileName) Then
+                            ' With rename selected, the existing file is kept. The entry goes to
+                            ' the temp folder and "tempdir*@!*entryname" is queued once for
+                            ' MoveAndRenameNewFiles, which moves it beside the existing file under
+                            ' a new name.
+                            If rbRenameNewFiles.Checked AndAlso System.IO.File.Exists(sCurExtractDir & "\" & e.FileName) Then
                                 Dim sTempDir As String = My.Computer.FileSystem.SpecialDirectories.Temp
                                 e.Extract(sTempDir, ExtractExistingFileAction.DoNotOverwrite)
                                 If Not arItems2Rename.Contains(sTempDir & "*@!*" & e.FileName) Then
@@ -115,9 +116,8 @@ Partial Public Class restore
                                 e.Extract(sRestoreDir, ExtractExistingFileAction.InvokeExtractProgressEvent)
                             End If
                         ElseIf ((folder2Restore.EndsWith("/")) And (e.FileName <> folder2Restore)) Then
-                            ' InStr matches the folder text anywhere in the entry name, not only
-                            ' at its start.
-                            If InStr(e.FileName, folder2Restore) > 0 Then
+                            ' The entry name must begin with the folder text.
+                            If e.FileName.StartsWith(folder2Restore) Then
                                 If rbRestore2FTP.Checked Then
                                     sRestoreDir = My.Computer.FileSystem.SpecialDirectories.Temp
                                     sCurExtractDir = sRestoreDir
@@ -290,6 +290,7 @@ Partial Public Class restore
             msg = "ERROR: message=" & ex.Message & " , source=" & ex.Source
             SetControlPropertyValue(lbInfo, "Text", msg)
             objlog.Write2LogFile(msg)
+            Throw
         End Try
     End Sub
 
@@ -568,6 +569,9 @@ Partial Public Class restore
         Try
             Dim dPercentValue As Double = 0
 
+            If iProgressMaxValue = 0 Then
+                Return 0
+            End If
             ' VB "/" is floating division, so this is the share of one step as a fraction of 100.
             dPercentValue = 100 / iProgressMaxValue
             Return dPercentValue
