@@ -35,16 +35,16 @@ Partial Public Class BackupProcessControl
             sFileAttribute = File.GetAttributes(sPath).ToString
 
             ' GetAttributes(...).ToString gives flag names such as "Directory, Archive", so these
-            ' are name substring tests. Non-System folders are removed recursively. Other items
-            ' are deleted only when Archive is set and System is not; anything else stays in
-            ' place.
+            ' are name substring tests. Non-System folders are removed recursively. Files are
+            ' deleted, whatever their other attributes, when System is not set; anything else
+            ' stays in place.
             If InStr(sFileAttribute.ToUpper, "Directory".ToUpper) > 0 And _
                     InStr(sFileAttribute.ToUpper, "System".ToUpper) <= 0 Then
                 DeleteDirSubDirsAndFiles(sPath)
 
                 LabelPercentSetValue(ProgressBar1.Value)
 
-            ElseIf InStr(sFileAttribute.ToUpper, "Archive".ToUpper) > 0 And _
+            ElseIf File.Exists(sPath) And _
                     InStr(sFileAttribute.ToUpper, "System".ToUpper) <= 0 Then
 
                 File.SetAttributes(sPath, FileAttributes.Normal)
