@@ -32,14 +32,12 @@ Partial Public Class BackupProcessControl
             e.CurrentEntry.ZipErrorAction = ZipErrorAction.Skip
 
         Catch ex As Exception
-            Dim ss As String = ex.Message
         End Try
     End Sub
 
     Private Function ShadowFile(ByVal sFile As String, Optional ByVal bIsCalledFromCopy As Boolean = True) As String
         Try
 
-            Dim iActionResult As Long
             Dim vshadow1 As vShadow
             Dim sShadowLocation, sDestinationFile, _FilePathRoot As String
             Dim sDatafilename As String
@@ -67,7 +65,6 @@ Partial Public Class BackupProcessControl
             If IO.File.Exists(sDestinationFile) Then
                 ' Attributes are cleared so the temp copy can later be overwritten or deleted.
                 IO.File.SetAttributes(sDestinationFile, IO.FileAttributes.Normal)
-                Dim qqq As Integer = 0
 
             End If
 
@@ -511,7 +508,6 @@ SkipCopy:
             If bkp_result <> BACKUP_RESULT.STOPED Then
                 If Not IsNothing(trd) Then
                     If (trd.ThreadState And ThreadState.Unstarted) <> 0 Then
-                        Dim iUnstarted As Integer = 0
                     ElseIf InStr(trd.ThreadState.ToString, ThreadState.Suspended.ToString) > 0 Then
                         trd = Nothing
                     ElseIf trd IsNot Thread.CurrentThread Then

@@ -405,7 +405,6 @@ Partial Module Module1
             ' exception returns False.
             bRet = True
         Catch ex As Exception
-            Dim ss As String = ex.Message
         End Try
 
         Return bRet
