@@ -90,9 +90,9 @@ Partial Public Class BackupProcessControl
 
             End If
         Catch ex As Exception
-            Dim sx As String = ex.Message
-            arBackupErrors.Add("ERROR : message=" & sx & " , file=" & sFile & " FUNCTION : ShadowFile")
-            If bENABLE_LOG_FILE AndAlso Not IsNothing(objLog) Then objLog.Write2LogFile("ERROR : message=" & sx & " , file=" & sFile & " FUNCTION : ShadowFile")
+            Dim sMsg As String = ex.Message
+            arBackupErrors.Add("ERROR : message=" & sMsg & " , file=" & sFile & " FUNCTION : ShadowFile")
+            If bENABLE_LOG_FILE AndAlso Not IsNothing(objLog) Then objLog.Write2LogFile("ERROR : message=" & sMsg & " , file=" & sFile & " FUNCTION : ShadowFile")
         End Try
         ' Only copy mode returns a path, and it returns that path even if no file was produced
         ' there. Backup mode and any failure return "".
@@ -107,11 +107,11 @@ Partial Public Class BackupProcessControl
                 If arShadowedFiles.Count > 0 Then
                     For Each sfilename As String In arShadowedFiles
                         AddHandler zip1.ZipError, AddressOf MyZipError
-                        Dim aa() As String = Split(sfilename, "*@!*")
-                        sLabelInfoMsg = "Updating Shadowed File : " & IO.Path.GetFileName(aa(0))
+                        Dim arShadowed() As String = Split(sfilename, "*@!*")
+                        sLabelInfoMsg = "Updating Shadowed File : " & IO.Path.GetFileName(arShadowed(0))
                         InvokeMethod(New MethodInvoker(AddressOf UpdateLabelInfoMsg), True)
-                        If bENABLE_LOG_FILE Then objLog.Write2LogFile("Updating Shadowed File : " & IO.Path.GetFileName(aa(0)))
-                        zip1.UpdateFile(aa(0), aa(1))
+                        If bENABLE_LOG_FILE Then objLog.Write2LogFile("Updating Shadowed File : " & IO.Path.GetFileName(arShadowed(0)))
+                        zip1.UpdateFile(arShadowed(0), arShadowed(1))
                     Next
                     ' The archive is saved once after all queued files are updated, and its path
                     ' is recorded only once in arZipFileItems.
@@ -139,11 +139,11 @@ Partial Public Class BackupProcessControl
             If Not IsNothing(arShadowedFiles) Then
                 If arShadowedFiles.Count > 0 Then
                     For Each sfilename As String In arShadowedFiles
-                        Dim aa() As String = Split(sfilename, "*@!*")
+                        Dim arShadowed() As String = Split(sfilename, "*@!*")
                         ' Read-only copies would otherwise fail to delete. The first failure stops
                         ' the loop and returns False.
-                        IO.File.SetAttributes(aa(0), IO.FileAttributes.Normal)
-                        IO.File.Delete(aa(0))
+                        IO.File.SetAttributes(arShadowed(0), IO.FileAttributes.Normal)
+                        IO.File.Delete(arShadowed(0))
                     Next
                 End If
             End If

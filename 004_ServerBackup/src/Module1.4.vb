@@ -166,13 +166,13 @@ Public Function CreateOutputFilename(ByVal sFileName As String, ByVal sExtension
         End If
         Dim s As String = Path.GetFileName(sFileName)
         sFileName = sFileName.Replace(dir, "")
-        Dim ss As String = Path.GetDirectoryName(sFileName)
+        Dim sSubDir As String = Path.GetDirectoryName(sFileName)
         Dim sFileNameWithoutExt As String = ""
 
         If bCheckInFTP = False Then
             sFileNameWithoutExt = dir + s + sExtension
         Else
-            sFileNameWithoutExt = dir + ss + "\" + s + sExtension
+            sFileNameWithoutExt = dir + sSubDir + "\" + s + sExtension
         End If
         If bCheckInFTP = False Then
             If File.Exists(sFileNameWithoutExt) Then
@@ -184,7 +184,7 @@ Public Function CreateOutputFilename(ByVal sFileName As String, ByVal sExtension
         Else
             If FTPFileExists(sFileNameWithoutExt, sUser, sPass) Then
                 Do
-                    sFileNameWithoutExt = dir + ss + "\" + s + "(" + Format(i, "00") + ")" + sExtension
+                    sFileNameWithoutExt = dir + sSubDir + "\" + s + "(" + Format(i, "00") + ")" + sExtension
                     i += 1
                 Loop While FTPFileExists(sFileNameWithoutExt, sUser, sPass) = True
             End If '//end if ... then

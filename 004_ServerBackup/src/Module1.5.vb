@@ -83,7 +83,7 @@ Partial Module Module1
             Dim sGuid As String = ""
             Dim sFirstBackupFile As String = ""
 
-            Dim z As New Security
+            Dim objSecurity As New Security
             sr = New StreamReader(selectedFile)
             Dim sLine As String
             Dim sTitle As String
@@ -164,7 +164,7 @@ Partial Module Module1
                         ' Blank passwords are not decrypted and stay as read.
                         If Trim(sPR) <> "" Then
                             'decrypt
-                            sPR = z.DecryptString(sPR)
+                            sPR = objSecurity.DecryptString(sPR)
                         End If
                     Case "PROCESS_PRIORITY="
                         sProcessPriority = sLine.Replace("PROCESS_PRIORITY=", "")
