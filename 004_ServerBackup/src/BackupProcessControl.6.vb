@@ -57,8 +57,7 @@ Partial Public Class BackupProcessControl
             Dim sCopyFolder As String = sTempFolder & "\" & Guid.NewGuid().ToString("N")
             IO.Directory.CreateDirectory(sCopyFolder)
             sDestinationFile = sCopyFolder & "\" & sDatafilename
-            ' Copied as kernel32 CopyFile with bFailIfExists did: an existing copy is kept.
-            If Not IO.File.Exists(sDestinationFile) Then IO.File.Copy(sShadowLocation, sDestinationFile)
+            IO.File.Copy(sShadowLocation, sDestinationFile)
             'remove the snapshot in case CopyFile fails to do it's job
             vshadow1.Dispose()
 

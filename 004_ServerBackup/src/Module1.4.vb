@@ -13,26 +13,6 @@ Private Function ShortDates(ByVal arDates As ArrayList) As ArrayList
         Dim sShortDatePattern As String = My.Computer.Info.InstalledUICulture.DateTimeFormat.ShortDatePattern
         Dim sShortTimePattern As String = My.Computer.Info.InstalledUICulture.DateTimeFormat.ShortTimePattern
         Dim sTimeSeparator As String = My.Computer.Info.InstalledUICulture.DateTimeFormat.TimeSeparator
-        ' First pass pads single-letter fields so every entry formats to a fixed width, e.g.
-        ' "M/d/yyyy" becomes "MM/dd/yyyy" and "h:mm tt" becomes "hh:mm:ss tt". A field already
-        ' doubled is left alone because its count is not 1.
-        If System.Text.RegularExpressions.Regex.Matches(sShortDatePattern, "M").Count = 1 Then sShortDatePattern = sShortDatePattern.Replace("M", "MM")
-        If System.Text.RegularExpressions.Regex.Matches(sShortDatePattern, "d").Count = 1 Then sShortDatePattern = sShortDatePattern.Replace("d", "dd")
-        If System.Text.RegularExpressions.Regex.Matches(sShortDatePattern, "y").Count = 1 Then sShortDatePattern = sShortDatePattern.Replace("y", "yyyy")
-        If System.Text.RegularExpressions.Regex.Matches(sShortTimePattern, "h").Count = 1 Then sShortTimePattern = sShortTimePattern.Replace("h", "hh")
-        If System.Text.RegularExpressions.Regex.Matches(sShortTimePattern, "m").Count = 1 Then sShortTimePattern = sShortTimePattern.Replace("m", "mm")
-        ' A pattern without seconds is replaced outright, using ":" rather than the culture's time
-        ' separator.
-        If InStr(sShortTimePattern, "s") <= 0 Then
-            sShortTimePattern = "hh:mm:ss tt"
-        ElseIf System.Text.RegularExpressions.Regex.Matches(sShortTimePattern, "s").Count = 1 Then
-            sShortTimePattern = sShortTimePattern.Replace("s", "ss")
-        End If
-        If System.Text.RegularExpressions.Regex.Matches(sShortTimePattern, "t").Count = 1 Then
-            sShortTimePattern = sShortTimePattern.Replace("t", "tt")
-        ElseIf System.Text.RegularExpressions.Regex.Matches(sShortTimePattern, "t").Count = 0 Then
-            sShortTimePattern += " tt"
-        End If
         ' The list is changed in place as well as returned; an entry CDate cannot parse raises the
         ' error to the caller, leaving the list partly converted.
         For i = 0 To arDates.Count - 1
@@ -45,8 +25,6 @@ Private Function ShortDates(ByVal arDates As ArrayList) As ArrayList
 
         ' Second pass reformats the sorted entries with the culture's own unpadded patterns for
         ' display.
-        sShortDatePattern = My.Computer.Info.InstalledUICulture.DateTimeFormat.ShortDatePattern
-        sShortTimePattern = My.Computer.Info.InstalledUICulture.DateTimeFormat.ShortTimePattern
         For i = 0 To arDates.Count - 1
             sDate = CStr(arDates(i))
             sDate = CDate(sDate).ToString(sShortDatePattern + " " + sShortTimePattern)
