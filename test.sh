@@ -14,6 +14,8 @@ OUT=tests/bin/Debug/net48
 # The runner is copied beside the tests, so the program's files (Settings.ini, recent lists)
 # land in the test output folder; HOME is a fresh folder for documents and Mono's registry.
 cp "$NUGET_DIR"/xunit.runner.console/2.9.3/tools/net472/* "$OUT/"
+# The settings of an earlier run go too, as they would not match that fresh registry.
+rm -f "$OUT/Settings.ini"
 export HOME=$(mktemp -d)
 # Schedules are written and read as US English times (README: "Start").
 LANG=en_US.UTF-8 MONO_IOMAP=all xvfb-run -a mono "$OUT/xunit.console.exe" "$OUT/Tests.dll" -noappdomain

@@ -184,6 +184,33 @@ Public Class BackupTests
     End Sub
 
     <Fact>
+    Public Sub ExcludedNamesAreWholeNames_SourcesAreDeletedWhenFinished()
+        Dim sDir As String = MainWindowTests.NewTempDir()
+        Dim sData As String = MakeSource(sDir)
+        ' A lone file, then two folders: deleting the first folder fills the progress bar.
+        Dim sFirst As String = Path.Combine(sDir, "first")
+        Dim sSecond As String = Path.Combine(sDir, "second")
+        Directory.CreateDirectory(sFirst)
+        Directory.CreateDirectory(sSecond)
+        File.WriteAllText(Path.Combine(sFirst, "c.txt"), "c")
+        File.WriteAllText(Path.Combine(sFirst, "d.txt"), "d")
+        File.WriteAllText(Path.Combine(sSecond, "e.txt"), "e")
+        Dim sTask As String = MainWindowTests.MakeTaskFile(sDir, "DelTask", Path.Combine(sData, "a.txt") & "*@!*" & sFirst & "*@!*" & sSecond & "*@!*",
+                                                          New String() {"BACKUP_TYPE=Full", "EXCLUDE_FILES=data.txt", "DELETE_WHEN_FINISHED=True"})
+        Try
+            RunTaskNow(sTask)
+            Assert.Equal("SUCCESS", TaskValue(sTask, "RESULT"))
+            ' "a.txt" is only a part of the listed "data.txt", so it is backed up.
+            Assert.Contains(Directory.GetFiles(Path.Combine(sDir, "out")), Function(f) Path.GetFileName(f).StartsWith("a.txt"))
+            Assert.False(File.Exists(Path.Combine(sData, "a.txt")))
+            Assert.False(Directory.Exists(sFirst))
+            Assert.False(Directory.Exists(sSecond))
+        Finally
+            CloseBackupWindow()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub RunSelectedTasks_AFailedDestinationDoesNotStopTheNext()
         Dim sDir As String = MainWindowTests.NewTempDir()
         Dim sData As String = MakeSource(sDir)
@@ -310,6 +337,52 @@ Public Class BackupTests
             UiThread.Run(Sub() If frmRestore IsNot Nothing Then frmRestore.Close())
             CloseBackupWindow()
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub HistoryDates_ShowOldRecordsAndDeleteOne()
+        Dim sDir As String = MainWindowTests.NewTempDir()
+        Dim sData As String = MakeSource(sDir)
+        Dim sA As String = Path.Combine(sData, "a.txt")
+        Dim sB As String = Path.Combine(sData, "b.txt")
+        ' Two records of one date, without the initial folder part that older task files lack.
+        Dim sTask As String = MainWindowTests.MakeTaskFile(sDir, "OldHistory", "", New String() {"HISTORY=D1*@!*" & sA & "#@$@#D1*@!*" & sB & "#@$@#"})
+        UiThread.Run(Sub()
+                         MainWindowTests.MainForm()
+                         Dim frmHistory As New historydate With {.TaskFile = sTask}
+                         frmHistory.Show()
+                         Try
+                             Dim ndDate As TreeNode = frmHistory.tvBackupDate.Nodes(0)
+                             Assert.Equal({sA, sB}, ndDate.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
+                             frmHistory.tvBackupDate.SelectedNode = ndDate.Nodes(0)
+                             frmHistory.btnDeleteFromHistory.PerformClick()
+                         Finally
+                             frmHistory.Close()
+                         End Try
+                     End Sub)
+        ' The other record and the key stay.
+        Assert.Equal("D1*@!*" & sB & "#@$@#", TaskValue(sTask, "HISTORY"))
+    End Sub
+
+    <Fact>
+    Public Sub RestoreWindowListsAFolderTree()
+        Dim sDir As String = MainWindowTests.NewTempDir()
+        Dim sData As String = MakeSource(sDir)
+        Directory.CreateDirectory(Path.Combine(sData, "sub", "one"))
+        Directory.CreateDirectory(Path.Combine(sData, "sub", "two", "deep"))
+        UiThread.Run(Sub()
+                         Dim frmRestore As New restore With {.SelectedFile = sData}
+                         frmRestore.Show()
+                         Try
+                             Dim ndRoot As TreeNode = frmRestore.TreeView1.Nodes(0)
+                             Assert.StartsWith("*INITIAL_DIR*", CStr(ndRoot.Tag))
+                             Assert.Equal(Path.Combine(sData, "a.txt"), ndRoot.Nodes(Path.Combine(sData, "a.txt")).Tag)
+                             Dim ndSub As TreeNode = ndRoot.Nodes(Path.Combine(sData, "sub"))
+                             Assert.Equal({"one", "two"}, ndSub.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).OrderBy(Function(s) s))
+                         Finally
+                             frmRestore.Close()
+                         End Try
+                     End Sub)
     End Sub
 
     <Fact>

@@ -169,6 +169,57 @@ Public Class TaskEditorTests
     End Sub
 
     <Fact>
+    Public Sub EditorSavesTheFtpPasswordAsTyped()
+        Dim sDir As String = MakeData()
+        Dim sTask As String = MainWindowTests.MakeTaskFile(sDir, "FtpEdit", Path.Combine(sDir, "a.txt") & "*@!*",
+                                                          New String() {"FTPServer=ftp://127.0.0.1:2121/", "Username=user", "Password=" & New Security().EncryptString("pass")})
+        UiThread.Run(Sub()
+                         Dim frm As Form1 = MainWindowTests.MainForm()
+                         frm.ClearTaskToolStripMenuItem.PerformClick()
+                         Module1.AddExistingTask(sTask, -1, False)
+                         WhenShown(Function(f) TypeOf f Is Explorer1,
+                                   Sub(f)
+                                       Dim exp As Explorer1 = CType(f, Explorer1)
+                                       ' A change of case alone is a new password; two saves store it once encrypted.
+                                       WhenShown(Function(g) TypeOf g Is ftpoptions,
+                                                 Sub(g)
+                                                     CType(g, ftpoptions).txtPassword.Text = "PASS"
+                                                     CType(g, ftpoptions).OK_Button.PerformClick()
+                                                 End Sub)
+                                       exp.TabControl1.SelectedTab = exp.TabPageTargetFolder
+                                       exp.btnFTPSetup.PerformClick()
+                                       exp.ToolStripButtonSaveTask.PerformClick()
+                                       exp.ToolStripButtonSaveTask.PerformClick()
+                                       exp.ToolStripButton3.PerformClick()
+                                   End Sub)
+                         frm.lvTasks.Items(0).Selected = True
+                         frm.ToolStripButtonEditTask.PerformClick()
+                     End Sub)
+        Dim sPassword As String = File.ReadAllLines(sTask).First(Function(s) s.StartsWith("Password=")).Substring(9)
+        Assert.Equal("PASS", New Security().DecryptString(sPassword))
+    End Sub
+
+    <Fact>
+    Public Sub ScheduleDialogKeepsTheRetryTimeAndOneTimeOnly()
+        UiThread.Run(Sub()
+                         MainWindowTests.MainForm()
+                         Dim dlg As New dates With {.RetryEvery = "2 Hours"}
+                         dlg.Show()
+                         Try
+                             Assert.Equal("2 Hours", dlg.RetryEvery)
+                             ' One-time-only picked while a repeat value is set resets the repeat and stays checked.
+                             dlg.rbDaily.Checked = True
+                             dlg.cbRepeatEvery.SelectedIndex = 5
+                             dlg.rbRunOneTimeOnly.PerformClick()
+                             Assert.True(dlg.rbRunOneTimeOnly.Checked)
+                             Assert.Equal("(none)", dlg.cbRepeatEvery.Text)
+                         Finally
+                             dlg.Close()
+                         End Try
+                     End Sub)
+    End Sub
+
+    <Fact>
     Public Sub WizardWritesItsTaskFile()
         Dim sDir As String = MakeData()
         Dim sItem As String = Path.Combine(sDir, "a.txt")

@@ -387,7 +387,7 @@ Partial Public Class BackupProcessControl
             bAUTOWATCH = CBool(Form1.lvTasks.Items(iTaskIndex).SubItems(43).Text)
             sLAST_BACKUP_FILE = Form1.lvTasks.Items(iTaskIndex).SubItems(44).Text
             sLastBackupType = Form1.lvTasks.Items(iTaskIndex).SubItems(46).Text
-            sTaskType = Form1.lvTasks.Items(iTaskIndex).SubItems(46).Text
+            sTaskType = Form1.lvTasks.Items(iTaskIndex).SubItems(47).Text
             bRetry = CBool(Form1.lvTasks.Items(iTaskIndex).SubItems(48).Text)
             sRetryEvery = Form1.lvTasks.Items(iTaskIndex).SubItems(49).Text
             sFirstBackupFile = Form1.lvTasks.Items(iTaskIndex).SubItems(50).Text

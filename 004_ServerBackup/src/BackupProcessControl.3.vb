@@ -95,7 +95,7 @@ Partial Public Class BackupProcessControl
             Dim iNeedSpace As Long = 0
             Dim sFILES() As String
             Dim sTempDir As String
-            Dim sTaskFiles As String = Form1.lvTasks.Items(iTaskIndex).SubItems(32).Text
+            Dim sTaskFiles As String = Form1.lvTasks.Items(iTaskIndex).SubItems(39).Text
             ' Task sources are kept in one column separated by "*@!*". Blank pieces are skipped.
             sFILES = Split(sTaskFiles, "*@!*")
             For Each sTempDir In sFILES
@@ -142,7 +142,7 @@ Partial Public Class BackupProcessControl
             trd.IsBackground = True
 
             ' The priority text must match exactly. Any other text keeps Normal.
-            Dim sTaskPriority As String = Form1.lvTasks.Items(iTaskIndex).SubItems(31).Text
+            Dim sTaskPriority As String = Form1.lvTasks.Items(iTaskIndex).SubItems(32).Text
             Dim tdpPriority As ThreadPriority = Threading.ThreadPriority.Normal
             Select Case sTaskPriority
                 Case "Above Normal"
@@ -311,9 +311,9 @@ Partial Public Class BackupProcessControl
                     sLabelInfoMsg = "Checking extentions : " + objFileInfo.Name
                     InvokeMethod(New MethodInvoker(AddressOf UpdateLabelInfoMsg), True)
                     If Not IncludesExt(objFileInfo.Extension.ToUpper()) Then
-                        ' The exclusion list is matched as a case-insensitive substring. For
-                        ' example, "a.txt" is excluded if the list holds "data.txt".
-                        If Not sEXCLUDE_FILES.ToUpper().Contains(objFileInfo.Name.ToUpper()) Then
+                        ' The exclusion list is matched by whole names between its ";"
+                        ' separators, ignoring case. "a.txt" is kept if the list holds "data.txt".
+                        If Not (";" & sEXCLUDE_FILES.ToUpper() & ";").Contains(";" & objFileInfo.Name.ToUpper() & ";") Then
                             ' ProgressBar2 goes to 1 when a file's copy step starts and to 2 when
                             ' it finishes.
                             ProgressBar2.Value = 1

@@ -32,8 +32,8 @@ Partial Public Class BackupProcessControl
 
     ''' <summary>
     ''' Returns paths, with "\" separators, of files not found in the backup record. Returns Nothing
-    ''' when there is nothing new, when the record is empty, or when any exception occurs, because
-    ''' errors are swallowed.
+    ''' when there is nothing new or when the record is empty. An exception is passed on to the
+    ''' caller.
     ''' </summary>
     Private Function FindNewFilesInDatArchive(ByVal sPaths() As String) As String()
 
@@ -148,8 +148,8 @@ Partial Public Class BackupProcessControl
 
 
         Catch ex As Exception
-
-
+            ' The error goes on to the run's own Catch, which marks the run FAILED.
+            Throw
         End Try
 
         Return sAllFilesToBeBackedup

@@ -193,17 +193,16 @@ Partial Public Class BackupProcessControl
                 If IO.Directory.Exists(ItemName) Then
                     Dim di As New IO.DirectoryInfo(ItemName)
                     If IsAcceptedFileAttribute(di.Attributes) Then
-                        ' Exclusion is a case-insensitive substring test against the whole
-                        ' sEXCLUDE_FILES string. Any name that appears anywhere in that string
-                        ' counts as excluded.
-                        If Not sEXCLUDE_FILES.ToUpper.Contains(di.Name.ToUpper) Then EstimatedTotalBytesForBackup = CalcDirsAndSubdirsFiles(ItemName)
+                        ' Exclusion is a case-insensitive test for the whole name between the
+                        ' ";" separators of the sEXCLUDE_FILES string.
+                        If Not (";" & sEXCLUDE_FILES.ToUpper & ";").Contains(";" & di.Name.ToUpper & ";") Then EstimatedTotalBytesForBackup = CalcDirsAndSubdirsFiles(ItemName)
                     End If
                 ElseIf IO.File.Exists(ItemName) Then
                     Dim fi As New IO.FileInfo(ItemName)
                     If IsAcceptedFileAttribute(fi.Attributes) Then
                         ' Files for which IncludesExt returns True are not counted.
                         If Not IncludesExt(fi.Extension) Then
-                            If Not sEXCLUDE_FILES.ToUpper.Contains(fi.Name.ToUpper) Then EstimatedTotalBytesForBackup = CalcDirsAndSubdirsFiles(ItemName)
+                            If Not (";" & sEXCLUDE_FILES.ToUpper & ";").Contains(";" & fi.Name.ToUpper & ";") Then EstimatedTotalBytesForBackup = CalcDirsAndSubdirsFiles(ItemName)
                         End If
                     End If
                 Else

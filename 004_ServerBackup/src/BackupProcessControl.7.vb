@@ -27,9 +27,8 @@ Partial Public Class BackupProcessControl
                 Exit Sub
             End If
 
-            ' This increment is not held under Maximum. Going past it raises
-            ' ArgumentOutOfRangeException, and the Catch records it before anything is deleted.
-            ProgressBar1.Value += 1
+            ' The increment is held under Maximum, so a full bar does not stop the delete.
+            If ProgressBar1.Value < ProgressBar1.Maximum Then ProgressBar1.Value += 1
             LabelPercentSetValue(ProgressBar1.Value)
 
             sFileAttribute = File.GetAttributes(sPath).ToString
@@ -353,10 +352,10 @@ Partial Public Class BackupProcessControl
                     Exit Sub
                 Else
                     If IncludesExt(sFileInfo.Extension) = False Then
-                        ' Exclusion is a case-insensitive substring test against the whole
-                        ' sEXCLUDE_FILES text. "a.txt" is skipped whenever the list holds
-                        ' "data.txt".
-                        If InStr(sEXCLUDE_FILES.ToUpper, sFileInfo.Name.ToUpper) <= 0 Then
+                        ' Exclusion is a case-insensitive test for the whole name between the
+                        ' ";" separators of sEXCLUDE_FILES, so "a.txt" is kept when the list
+                        ' holds "data.txt".
+                        If InStr(";" & sEXCLUDE_FILES.ToUpper & ";", ";" & sFileInfo.Name.ToUpper & ";") <= 0 Then
 
                             sBaseFilePath = ""
 
@@ -484,8 +483,8 @@ Partial Public Class BackupProcessControl
                     Exit Sub
                 Else
 
-                    ' Same substring rule for folders. Folders get no IncludesExt check.
-                    If InStr(sEXCLUDE_FILES.ToUpper, sDirInfo.Name.ToUpper) <= 0 Then
+                    ' Same whole-name rule for folders. Folders get no IncludesExt check.
+                    If InStr(";" & sEXCLUDE_FILES.ToUpper & ";", ";" & sDirInfo.Name.ToUpper & ";") <= 0 Then
 
                         If bCANCEL_ALL_ACTIONS = True Then
                             AbortAll()

@@ -242,14 +242,15 @@ Partial Public Class Explorer1
             sw.WriteLine("FTPServer=" & sFTPServer)
             sw.WriteLine("Username=" & sUsername)
 
-            ' Only a non-blank password is encrypted; a blank one is written as empty. After this,
-            ' sPassword holds the encrypted form, not the typed text.
+            ' Only a non-blank password is encrypted; a blank one is written as empty. sPassword
+            ' keeps the typed text, so a second save encrypts it once again, not twice.
+            Dim sEncryptedPassword As String = sPassword
             If Trim(sPassword) <> "" Then
                 Sec = New Security
-                sPassword = Sec.EncryptString(sPassword)
+                sEncryptedPassword = Sec.EncryptString(sPassword)
             End If
 
-            sw.WriteLine("Password=" & sPassword)
+            sw.WriteLine("Password=" & sEncryptedPassword)
 
             sw.WriteLine("PROCESS_PRIORITY=" & cbProcessPriority.Text)
             '### ADDED "SHUTDOWN PC"
@@ -324,9 +325,10 @@ Partial Public Class Explorer1
 
             Return True
         Catch excep
+            MsgBox(excep.Message, MsgBoxStyle.Critical, "ServerBackup")
         End Try
-        ' Any exception while writing makes the save report False. The callers then leave
-        ' bModified set.
+        ' Any exception while writing is shown and makes the save report False. The callers then
+        ' leave bModified set.
         Return False
     End Function
 

@@ -26,9 +26,10 @@ Partial Public Class Explorer1
                     bFound = True
                     Exit For
                 Else
-                    ' bFound is passed ByVal, so a match found below this level does not change
-                    ' bFound here, and the returned node is not used.
-                    FindInMyComputerNodes(sItem, nd.Nodes, bFound)
+                    ' bFound is passed ByVal, so a match found below this level comes back as
+                    ' the returned node.
+                    selNode = FindInMyComputerNodes(sItem, nd.Nodes, bFound)
+                    If Not IsNothing(selNode) Then Return selNode
                 End If
             Next
             If bFound Then
@@ -732,10 +733,10 @@ Partial Public Class Explorer1
         If FTPOptions1.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
 
             ' Joins the values with the same "*@!*" separator that NewValues must use. The
-            ' comparison ignores case, so an edit that only changes case is not applied.
+            ' comparison keeps case, so an edit that only changes case is applied too.
             Dim sInVal As String = sFTPServer & "*@!*" & sUsername & "*@!*" & sPassword
             Dim sOutVal As String = FTPOptions1.NewValues
-            If sInVal.ToUpper <> sOutVal.ToUpper Then
+            If sInVal <> sOutVal Then
                 ' The split must give three parts: server, user and password. The server goes to
                 ' txtFTPServer; sFTPServer itself is left as it was.
                 Dim sAr() As String = Split(sOutVal, "*@!*")

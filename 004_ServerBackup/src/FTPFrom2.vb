@@ -161,10 +161,10 @@ Public Class FTPFrom2
 	End Sub
 
 	''' <summary>
-	''' KeyDown runs before the pressed key changes Text, so this sees the text as it was before
-	''' this key. Unlike validation, the text is not trimmed here.
+	''' KeyUp runs after the pressed key changed Text, so this sees the text with this key. Unlike
+	''' validation, the text is not trimmed here.
 	''' </summary>
-	Private Sub txtFTPUsernameFrom_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtFTPUsernameFrom.KeyDown
+	Private Sub txtFTPUsernameFrom_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtFTPUsernameFrom.KeyUp
 		If Me.txtFTPUsernameFrom.Text.ToUpper = "ANONYMOUS" Then
 			Me.txtFTPPasswordFrom.Enabled = False
 		Else
@@ -172,7 +172,7 @@ Public Class FTPFrom2
 		End If
 	End Sub
 
-	Private Sub txtFTPUsername2_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtFTPUsername2.KeyDown
+	Private Sub txtFTPUsername2_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtFTPUsername2.KeyUp
 		If Me.txtFTPUsername2.Text.ToUpper = "ANONYMOUS" Then
 			Me.txtFTPPassword2.Enabled = False
 		Else

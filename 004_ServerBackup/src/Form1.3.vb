@@ -551,6 +551,8 @@ Partial Public Class Form1
             fi.szDisplayName = New String(vbNullChar, MAX_PATH)
             fi.szTypeName = New String(vbNullChar, 80)
             Dim hImg As IntPtr = SHGetFileInfo(sItem, 0, fi, Marshal.SizeOf(fi), SHGFI.Icon Or SHGFI.SmallIcon)
+            ' The shell's icon is not used below, so its handle is freed at once.
+            DestroyIcon(fi.hIcon)
             Dim icoTmp As Icon
             ' Paths without an extension, such as folders, get the bundled generic icon.
             If Path.GetExtension(sItem) = "" Then

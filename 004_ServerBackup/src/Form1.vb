@@ -152,6 +152,7 @@ Partial Public Class Form1
     ''' With icon flags, a zero return means the call failed.
     ''' </summary>
     Private Declare Auto Function SHGetFileInfo Lib "shell32.dll" (ByVal pszPath As String, ByVal dwFileAttributes As Integer, ByRef psfi As SHFILEINFO, ByVal cbFileInfo As Integer, ByVal uFlags As Integer) As IntPtr
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
 
 #End Region 'VARIOUS VARIABLES AND DECLARATIONS
 

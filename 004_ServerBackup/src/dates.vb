@@ -90,8 +90,8 @@ Public Class dates
             Next
         End If
 
-        ' Selecting "(none)" here raises cbRepeatEvery_SelectedIndexChanged. That handler clears
-        ' one-time-only for any non-empty text, so the radio must be checked after this line.
+        ' Selecting "(none)" here raises cbRepeatEvery_SelectedIndexChanged, which leaves
+        ' one-time-only as it is; the radio is checked after this line.
         cbRepeatEvery.SelectedIndex = 0
         cbHoursMins.SelectedIndex = 0
         ' Integer 1 converts to True. This raises rbRunOneTimeOnly_CheckedChanged, which disables
@@ -99,10 +99,11 @@ Public Class dates
         rbRunOneTimeOnly.Checked = 1
 
         chkRetryIfFailed.Checked = bRetry
-        cbRetryIfFailedMinsHours.SelectedIndex = 0
         ' The field must hold a number, a space and a unit. With no space, sFields(1) is out of
-        ' range. A non-numeric first part makes CDec throw.
+        ' range. A non-numeric first part makes CDec throw. It is split before the unit box is
+        ' set, because that box's change handler rewrites the field.
         Dim sFields() As String = Split(Trim(sRetryEvery), " ")
+        cbRetryIfFailedMinsHours.SelectedIndex = 0
         ' NumericUpDown keeps its default range of 0 to 100 here, so a value outside it throws
         ' ArgumentOutOfRangeException.
         udRetryIfFailed.Value = CDec(sFields(0))
@@ -367,10 +368,10 @@ Public Class dates
     End Sub
 
     ''' <summary>
-    ''' Any non-empty selection, "(none)" included, clears one-time-only.
+    ''' Any repeat value clears one-time-only; an empty selection and "(none)" leave it.
     ''' </summary>
     Private Sub cbRepeatEvery_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbRepeatEvery.SelectedIndexChanged
-        If cbRepeatEvery.Text <> "" Then
+        If cbRepeatEvery.Text <> "" And cbRepeatEvery.Text <> "(none)" Then
             If rbRunOneTimeOnly.Checked Then
                 ' Integer 0 converts to False.
                 rbRunOneTimeOnly.Checked = 0

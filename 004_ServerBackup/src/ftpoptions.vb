@@ -85,10 +85,9 @@ Public Class ftpoptions
         Cancel_Button.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "/images/btnback.bmp")
     End Sub
 
-    Private Sub txtUsername_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtUsername.KeyDown
-        ' KeyDown fires before the key reaches Text, so this sees the text from before the
-        ' keystroke, untrimmed. Disabling the box does not clear it, and OK still returns its
-        ' text.
+    Private Sub txtUsername_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtUsername.KeyUp
+        ' KeyUp fires after the key reached Text, so this sees the text with the keystroke,
+        ' untrimmed. Disabling the box does not clear it, and OK still returns its text.
         If txtUsername.Text.ToUpper = "ANONYMOUS" Then
             txtPassword.Enabled = False
         Else

@@ -124,7 +124,8 @@ Public Class historydate
                             If (InStr(sHistory(1), "*INITIAL_DIR*") > 0) Then
                                 ' Part 0 is the saved item and part 1 is its initial folder. Part
                                 ' 1 is kept in the Tag so OK and Delete can rebuild the exact
-                                ' record text.
+                                ' record text. A record without it, as older task files hold, gets
+                                ' no Tag.
                                 sInitialDir = Split(sHistory(1), "*INITIAL_DIR*") '/1
                                 sHistory(1) = sInitialDir(0)
                             End If
@@ -134,15 +135,15 @@ Public Class historydate
                             If (InStr(sHistory(1).ToUpper, "FTP://") > 0) Then
                                 Dim rootFTPNode As TreeNode = tvBackupDate.Nodes.Add(sHistory(0), sHistory(0), Me.AddTreeViewImages(sHistory(0), True))
                                 Dim childFTPNode As TreeNode = rootFTPNode.Nodes.Add(sHistory(1), sHistory(1), Me.AddTreeViewImages(sHistory(1)))
-                                childFTPNode.Tag = "*INITIAL_DIR*" + sInitialDir(1) '/1
+                                If Not IsNothing(sInitialDir) Then childFTPNode.Tag = "*INITIAL_DIR*" + sInitialDir(1) '/1
                             ElseIf (System.IO.File.Exists(sHistory(1))) Then
                                 Dim rootOKNode As TreeNode = tvBackupDate.Nodes.Add(sHistory(0), sHistory(0), Me.AddTreeViewImages(sHistory(0), True))
                                 Dim childOKNode As TreeNode = rootOKNode.Nodes.Add(sHistory(1), sHistory(1), Me.AddTreeViewImages(sHistory(1)))
-                                childOKNode.Tag = "*INITIAL_DIR*" + sInitialDir(1) '/1
+                                If Not IsNothing(sInitialDir) Then childOKNode.Tag = "*INITIAL_DIR*" + sInitialDir(1) '/1
                             ElseIf (System.IO.Directory.Exists(sHistory(1))) Then
                                 Dim rootOKNode As TreeNode = tvBackupDate.Nodes.Add(sHistory(0), sHistory(0), Me.AddTreeViewImages(sHistory(0), True))
-                                Dim childOKNode As TreeNode = rootOKNode.Nodes.Add(sInitialDir(0), sInitialDir(0), Me.AddTreeViewImages(sInitialDir(0)))
-                                childOKNode.Tag = "*INITIAL_DIR*" + sInitialDir(1) '/1
+                                Dim childOKNode As TreeNode = rootOKNode.Nodes.Add(sHistory(1), sHistory(1), Me.AddTreeViewImages(sHistory(1)))
+                                If Not IsNothing(sInitialDir) Then childOKNode.Tag = "*INITIAL_DIR*" + sInitialDir(1) '/1
                             End If
                         Else
                             Dim sInitialDir() As String = Nothing
@@ -152,7 +153,7 @@ Public Class historydate
                             End If
                             '
                             Dim childForExistingRootNode As TreeNode = fnode.Nodes.Add(sHistory(1), sHistory(1), Me.AddTreeViewImages(sHistory(1)))
-                            childForExistingRootNode.Tag = "*INITIAL_DIR*" + sInitialDir(1) '/1
+                            If Not IsNothing(sInitialDir) Then childForExistingRootNode.Tag = "*INITIAL_DIR*" + sInitialDir(1) '/1
                         End If
                     End If
                 Next
@@ -525,9 +526,6 @@ Public Class historydate
                     sDel &= curNode.Text & "*@!*" & rn.Text & rn.Tag & "#@$@#"
                 Next
             ElseIf (curNode.Level = 1) Then
-                If (tvBackupDate.Nodes.Count = 1) Then
-                    sDel = "HISTORY="
-                End If
                 sDel &= curNode.Parent.Text & "*@!*" & curNode.Text & curNode.Tag & "#@$@#"
             End If
             '

@@ -229,7 +229,7 @@ Public Class loginfo
             sr.Close() 'And Close file
             sr = Nothing 'Release memmory
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, "ServerBackup")
         End Try
     End Sub
 

@@ -188,8 +188,9 @@ Partial Public Class restore
         Return Nothing
     End Function
     ''' <summary>
-    ''' node is ByRef. It is moved to each subdirectory before recursing and reset to parentnode
-    ''' when a directory has no subdirectories. The return value is that current node.
+    ''' node is ByRef. Each subdirectory is recursed into with its own node, so its siblings stay
+    ''' under node; node is reset to parentnode when a directory has no subdirectories. The return
+    ''' value is that current node.
     ''' </summary>
     Function PopulateTreeViewDir(ByVal sDir As String, ByRef node As TreeNode, ByVal parentnode As TreeNode) As TreeNode
         Dim sDirError As String
@@ -204,15 +205,14 @@ Partial Public Class restore
 
                 For Each file In Directory.GetFiles(sDir)
                     fileInfo = New System.IO.FileInfo(file)
-                    node.Nodes.Add(file, Path.GetFileName(file))
-                    node.Tag = file
+                    nodesub = node.Nodes.Add(file, Path.GetFileName(file))
+                    nodesub.Tag = file
                 Next
 
                 For Each dir In Directory.GetDirectories(sDir)
                     nodesub = node.Nodes.Add(dir, GetPathLastDirectoryName(dir))
                     nodesub.Tag = dir
-                    node = nodesub
-                    PopulateTreeViewDir(dir, node, parentnode)
+                    PopulateTreeViewDir(dir, nodesub, parentnode)
                 Next
                 Dim subdirs As String()
                 subdirs = System.IO.Directory.GetDirectories(sDir)
@@ -373,10 +373,11 @@ Partial Public Class restore
                         ElseIf bOverwriteIfOlder = True Then
                             Dim dFTPFileDateTime As Date = FTPFileDate(sFTPBaseDir & sFTPDirRest, sUsername, sPassword)
                             Dim Finfo As FileInfo = New FileInfo(destPath & "\" & sFTPDirRest.Replace("/", "\"))
-                            ' The local copy is replaced only when its LastWriteTime is later than
-                            ' the server timestamp. FTPFileDate gives Date.MinValue when it cannot
-                            ' read the date, and in that case any existing local file is replaced.
-                            If Finfo.LastWriteTime > dFTPFileDateTime Then
+                            ' The local copy is replaced only when its LastWriteTime is earlier
+                            ' than the server timestamp. FTPFileDate gives Date.MinValue when it
+                            ' cannot read the date, and in that case any existing local file is
+                            ' kept.
+                            If Finfo.LastWriteTime < dFTPFileDateTime Then
                                 ' File.Delete fails on a read-only file, so the attributes are
                                 ' reset to Normal first.
                                 System.IO.File.SetAttributes(destPath & "\" & sFTPDirRest.Replace("/", "\"), FileAttributes.Normal)
@@ -507,7 +508,7 @@ Partial Public Class restore
                         ElseIf bOverwriteIfOlder = True Then
                             Dim dFTPFileDateTime As Date = FTPFileDate(sSourceFile, sUsername, sPassword)
                             Dim Finfo As FileInfo = New FileInfo(sTargetFile & "\" & sRestFTPPAth.Replace("/", "\"))
-                            If Finfo.LastWriteTime > dFTPFileDateTime Then
+                            If Finfo.LastWriteTime < dFTPFileDateTime Then
                                 System.IO.File.SetAttributes(sTargetFile & "\" & sRestFTPPAth.Replace("/", "\"), FileAttributes.Normal)
                                 System.IO.File.Delete(sTargetFile & "\" & sRestFTPPAth.Replace("/", "\"))
                             Else

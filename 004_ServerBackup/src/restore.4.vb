@@ -160,7 +160,7 @@ Partial Public Class restore
         Try
             ' Start with the root directory and add all sub directories one by one.
             ' Get the Array of Directories.
-            If System.IO.File.GetAttributes(sourcePath) = FileAttributes.Archive Then
+            If System.IO.File.Exists(sourcePath) Then
                 arDirsAndFiles.Add(sourcePath)
                 Return arDirsAndFiles
             End If
@@ -425,8 +425,9 @@ Partial Public Class restore
             If treeNode.Level = 0 Then
                 TreeView1.Nodes.Remove(treeNode)
             Else
-                TreeView1.Nodes.Remove(treeNode)
+                ' The full path is read while the node is still in the tree.
                 arRemovedItems.Add(treeNode.FullPath)
+                TreeView1.Nodes.Remove(treeNode)
             End If
         Catch
         End Try
@@ -546,7 +547,7 @@ Partial Public Class restore
                     If iNotExistsCnt = 1 Then
                         MsgBox("File ''" & strFile & "'' does not exist", MsgBoxStyle.OkOnly, "ServerBackup")
                         Exit Sub
-                    ElseIf iNotExistsCnt < TreeView1.Nodes.Count - 1 Then
+                    ElseIf iNotExistsCnt < TreeView1.Nodes.Count Then
                         If MsgBox(iNotExistsCnt & " files does not exist, continue?", MsgBoxStyle.YesNo, "ServerBackup") = MsgBoxResult.No Then
                             Exit Sub
                         End If
