@@ -120,6 +120,9 @@ Public Class BackupTests
                 ' The first date, with all its items.
                 DirectCast(frm, historydate).tvBackupDate.Nodes(0).Checked = True
                 DirectCast(frm, historydate).OK_Button.PerformClick()
+            ElseIf frm.GetType.Name = "MessageBoxForm" Then
+                ' The notice before the FTP setup of a Copy backup's restore.
+                frm.Close()
             ElseIf TypeOf frm Is ftpoptions Then
                 DirectCast(frm, ftpoptions).txtFTPServer.Text = "ftp://127.0.0.1:2121/"
                 DirectCast(frm, ftpoptions).txtUsername.Text = "user"
@@ -412,6 +415,43 @@ Public Class BackupTests
             If Not prcFtp.HasExited Then prcFtp.Kill()
             UiThread.Run(Sub() If frmRestore IsNot Nothing Then frmRestore.Close())
             CloseBackupWindow()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub RestoreByHistoryFromFtpReplacesOnlyOlderLocalFiles()
+        Dim sDir As String = MainWindowTests.NewTempDir()
+        Dim sFtpDir As String = Path.Combine(sDir, "ftp")
+        Directory.CreateDirectory(Path.Combine(sFtpDir, "data"))
+        Dim sTarget As String = Path.Combine(sDir, "restored")
+        Directory.CreateDirectory(Path.Combine(sTarget, "data"))
+        ' The server's copies are an hour old; the local a.txt is older, the local b.txt newer.
+        For Each sName As String In New String() {"a.txt", "b.txt"}
+            File.WriteAllText(Path.Combine(sFtpDir, "data", sName), "server")
+            File.SetLastWriteTime(Path.Combine(sFtpDir, "data", sName), Now.AddHours(-1))
+            File.WriteAllText(Path.Combine(sTarget, "data", sName), "local")
+        Next
+        File.SetLastWriteTime(Path.Combine(sTarget, "data", "a.txt"), Now.AddHours(-3))
+        File.SetLastWriteTime(Path.Combine(sTarget, "data", "b.txt"), Now.AddHours(2))
+        Dim prcFtp As Process = StartFtpServer(sFtpDir)
+        Dim frmRestore As restore = Nothing
+        Try
+            Dim sTask As String = MainWindowTests.MakeTaskFile(sDir, "FtpCopyTask", "", New String() {"HISTORY=D1*@!*ftp://127.0.0.1:2121/data*INITIAL_DIR*LASTBACKUP*BACKUP_TYPE*Copy#@$@#"})
+            UiThread.Run(Sub()
+                             Dim frm As Form1 = MainWindowTests.MainForm()
+                             frm.ClearTaskToolStripMenuItem.PerformClick()
+                             Module1.AddExistingTask(sTask, -1, False)
+                             frmRestore = RestoreByHistory()
+                             frmRestore.txtRestoreDir.Text = sTarget
+                             frmRestore.rbOverwriteIfOlder.Checked = True
+                             frmRestore.btnStartStop.PerformClick()
+                         End Sub)
+            Assert.True(UiThread.WaitFor(Function() frmRestore.btnStartStop.Text = "Start", 60))
+            Assert.Equal("server", File.ReadAllText(Path.Combine(sTarget, "data", "a.txt")))
+            Assert.Equal("local", File.ReadAllText(Path.Combine(sTarget, "data", "b.txt")))
+        Finally
+            If Not prcFtp.HasExited Then prcFtp.Kill()
+            UiThread.Run(Sub() If frmRestore IsNot Nothing Then frmRestore.Close())
         End Try
     End Sub
 

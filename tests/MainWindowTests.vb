@@ -227,8 +227,9 @@ Public Class MainWindowTests
     Public Sub EveryWindowOpens()
         UiThread.Run(Sub()
                          MainForm()
+                         ' The schedule dialog gets its retry time, as from its opener, the wizard.
                          For Each frm As Form In New Form() {New AboutBox1, New SplashScreen1, New _2StepBackupWizard, New dirinfo, New trialwarning,
-                                                            New FTPCopyLocal, New FTPFrom2, New dates, New errorreport,
+                                                            New FTPCopyLocal, New FTPFrom2, New dates With {.RetryEvery = "30 Minutes"}, New errorreport,
                                                             New ftpoptions, New historydate, New loginfo, New options, New register, New restore, New Explorer1}
                              frm.Show()
                              Assert.True(frm.Visible, frm.Name)
