@@ -84,6 +84,10 @@ Public Class TaskEditorTests
                                        NodeOf(exp.TreeView, Path.Combine(sDir, "sub")).Checked = True
                                        exp.txtTaskName.Text = "NewOne"
                                        exp.txtBackupTo.Text = Path.Combine(sDir, "out")
+                                       ' The FTP setup opens before any user name is given.
+                                       exp.TabControl1.SelectedTab = exp.TabPageTargetFolder
+                                       WhenShown(Function(g) TypeOf g Is ftpoptions, Sub(g) Assert.True(CType(g, ftpoptions).txtPassword.Enabled))
+                                       exp.btnFTPSetup.PerformClick()
                                        exp.TabControl1.SelectedTab = exp.TabPageSchedule
                                        exp.rbDaily.Checked = True
                                        exp.btnAddDate.PerformClick()

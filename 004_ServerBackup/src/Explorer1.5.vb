@@ -722,8 +722,9 @@ Partial Public Class Explorer1
         FTPOptions1.txtFTPServer.Text = sFTPServer
         FTPOptions1.txtUsername.Text = sUsername
 
-        ' The anonymous login has no password, so its password box is disabled.
-        If sUsername.ToUpper = "ANONYMOUS" Then
+        ' The anonymous login has no password, so its password box is disabled. A new task has no
+        ' user name yet, which UCase reads as empty.
+        If UCase(sUsername) = "ANONYMOUS" Then
             FTPOptions1.txtPassword.Enabled = False
         Else
             FTPOptions1.txtPassword.Enabled = True
