@@ -243,7 +243,7 @@ Partial Public Class Explorer1
             sw.WriteLine("Username=" & sUsername)
 
             ' Only a non-blank password is encrypted; a blank one is written as empty. sPassword
-            ' keeps the typed text, so a second save encrypts it once again, not twice.
+            ' keeps the typed text, so every save writes it encrypted only once.
             Dim sEncryptedPassword As String = sPassword
             If Trim(sPassword) <> "" Then
                 Sec = New Security
