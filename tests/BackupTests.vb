@@ -385,6 +385,18 @@ Public Class BackupTests
                          Finally
                              frmRestore.Close()
                          End Try
+                         ' A GZ archive, which the zip reader can't open, is listed as a file to copy.
+                         Dim sGz As String = Path.Combine(sDir, "notes.gz")
+                         File.WriteAllBytes(sGz, New Byte() {&H1F, &H8B, 8, 0})
+                         Using tmrAnswer As Timer = NewAnswerTimer()
+                             frmRestore = New restore With {.SelectedFile = sGz}
+                             frmRestore.Show()
+                         End Using
+                         Try
+                             Assert.Equal("*BACKUP_TYPE*Copy", frmRestore.TreeView1.Nodes(sGz).Tag)
+                         Finally
+                             frmRestore.Close()
+                         End Try
                      End Sub)
     End Sub
 
@@ -411,6 +423,18 @@ Public Class BackupTests
                              Assert.Equal(Path.Combine(sDownloadDir, "data.zip"), frmRestore.TreeView1.Nodes(0).Text.Replace("\", "/"))
                              Assert.Equal("data", frmRestore.TreeView1.Nodes(0).Nodes(0).Text)
                          End Sub)
+
+            ' A restore to the server whose upload fails says so: "data" there is a file, so data/a.txt can't be stored.
+            File.WriteAllText(Path.Combine(sFtpDir, "data"), "")
+            UiThread.Run(Sub()
+                             frmRestore.rbRestore2FTP.Checked = True
+                             Using tmrAnswer As Timer = NewAnswerTimer()
+                                 frmRestore.btnFTPSetup.PerformClick()
+                             End Using
+                             frmRestore.btnStartStop.PerformClick()
+                         End Sub)
+            Assert.True(UiThread.WaitFor(Function() frmRestore.btnStartStop.Text = "Start", 60))
+            Assert.Equal("Operation failed!", frmRestore.lbInfo.Text)
         Finally
             If Not prcFtp.HasExited Then prcFtp.Kill()
             UiThread.Run(Sub() If frmRestore IsNot Nothing Then frmRestore.Close())
@@ -433,6 +457,8 @@ Public Class BackupTests
         Next
         File.SetLastWriteTime(Path.Combine(sTarget, "data", "a.txt"), Now.AddHours(-3))
         File.SetLastWriteTime(Path.Combine(sTarget, "data", "b.txt"), Now.AddHours(2))
+        ' A name in mixed case is fetched as it is named on the server.
+        File.WriteAllText(Path.Combine(sFtpDir, "data", "New.txt"), "server")
         Dim prcFtp As Process = StartFtpServer(sFtpDir)
         Dim frmRestore As restore = Nothing
         Try
@@ -449,6 +475,7 @@ Public Class BackupTests
             Assert.True(UiThread.WaitFor(Function() frmRestore.btnStartStop.Text = "Start", 60))
             Assert.Equal("server", File.ReadAllText(Path.Combine(sTarget, "data", "a.txt")))
             Assert.Equal("local", File.ReadAllText(Path.Combine(sTarget, "data", "b.txt")))
+            Assert.Equal("server", File.ReadAllText(Path.Combine(sTarget, "data", "New.txt")))
         Finally
             If Not prcFtp.HasExited Then prcFtp.Kill()
             UiThread.Run(Sub() If frmRestore IsNot Nothing Then frmRestore.Close())

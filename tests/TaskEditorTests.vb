@@ -80,6 +80,10 @@ Public Class TaskEditorTests
                          WhenShown(Function(f) TypeOf f Is Explorer1,
                                    Sub(f)
                                        Dim exp As Explorer1 = CType(f, Explorer1)
+                                       ' Clear unchecks the tree along with the list of added items.
+                                       NodeOf(exp.TreeView, Path.Combine(sDir, "sub")).Checked = True
+                                       exp.ToolStripButtonClear.PerformClick()
+                                       Assert.False(NodeOf(exp.TreeView, Path.Combine(sDir, "sub")).Checked)
                                        NodeOf(exp.TreeView, Path.Combine(sDir, "a.txt")).Checked = True
                                        NodeOf(exp.TreeView, Path.Combine(sDir, "sub")).Checked = True
                                        exp.txtTaskName.Text = "NewOne"
@@ -184,13 +188,20 @@ Public Class TaskEditorTests
                          WhenShown(Function(f) TypeOf f Is Explorer1,
                                    Sub(f)
                                        Dim exp As Explorer1 = CType(f, Explorer1)
+                                       ' A second FTP setup starts from the server set in the first.
+                                       WhenShown(Function(g) TypeOf g Is ftpoptions,
+                                                 Sub(g)
+                                                     CType(g, ftpoptions).txtFTPServer.Text = "ftp://127.0.0.1:2121/new/"
+                                                     CType(g, ftpoptions).OK_Button.PerformClick()
+                                                 End Sub)
+                                       exp.TabControl1.SelectedTab = exp.TabPageTargetFolder
+                                       exp.btnFTPSetup.PerformClick()
                                        ' A change of case alone is a new password; two saves store it once encrypted.
                                        WhenShown(Function(g) TypeOf g Is ftpoptions,
                                                  Sub(g)
                                                      CType(g, ftpoptions).txtPassword.Text = "PASS"
                                                      CType(g, ftpoptions).OK_Button.PerformClick()
                                                  End Sub)
-                                       exp.TabControl1.SelectedTab = exp.TabPageTargetFolder
                                        exp.btnFTPSetup.PerformClick()
                                        exp.ToolStripButtonSaveTask.PerformClick()
                                        exp.ToolStripButtonSaveTask.PerformClick()
@@ -201,6 +212,7 @@ Public Class TaskEditorTests
                      End Sub)
         Dim sPassword As String = File.ReadAllLines(sTask).First(Function(s) s.StartsWith("Password=")).Substring(9)
         Assert.Equal("PASS", New Security().DecryptString(sPassword))
+        Assert.Contains("FTPServer=ftp://127.0.0.1:2121/new/", File.ReadAllLines(sTask))
     End Sub
 
     <Fact>
@@ -237,6 +249,21 @@ Public Class TaskEditorTests
                                        NodeOf(wiz.ExpTree1, sItem).Checked = True
                                        wiz.btnNext.PerformClick()
                                        wiz.txtBackupTo.Text = Path.Combine(sDir, "out")
+                                       ' A second FTP setup that changes only the password keeps the server of the first.
+                                       WhenShown(Function(g) TypeOf g Is ftpoptions,
+                                                 Sub(g)
+                                                     CType(g, ftpoptions).txtFTPServer.Text = "ftp://127.0.0.1:2121/"
+                                                     CType(g, ftpoptions).txtUsername.Text = "user"
+                                                     CType(g, ftpoptions).txtPassword.Text = "pass"
+                                                     CType(g, ftpoptions).OK_Button.PerformClick()
+                                                 End Sub)
+                                       wiz.btnFTPSetup.PerformClick()
+                                       WhenShown(Function(g) TypeOf g Is ftpoptions,
+                                                 Sub(g)
+                                                     CType(g, ftpoptions).txtPassword.Text = "other"
+                                                     CType(g, ftpoptions).OK_Button.PerformClick()
+                                                 End Sub)
+                                       wiz.btnFTPSetup.PerformClick()
                                        WhenShown(Function(g) TypeOf g Is dates,
                                                  Sub(g)
                                                      Dim dlg As dates = CType(g, dates)
@@ -255,6 +282,7 @@ Public Class TaskEditorTests
                          Dim arLines() As String = File.ReadAllLines(sTask)
                          Assert.Contains("SELECTED_TREE_ITEMS=" & sItem & "*@!*", arLines)
                          Assert.Contains("BACKUP_TO=" & Path.Combine(sDir, "out"), arLines)
+                         Assert.Contains("FTPServer=ftp://127.0.0.1:2121/", arLines)
                          Assert.Contains(arLines, Function(s) s.StartsWith("RUN_TASK_AT=Run Daily at ") AndAlso s.EndsWith("*@!*"))
                          Assert.Equal(Path.GetFileNameWithoutExtension(sTask) & ";", MainWindowTests.TaskNames(frm))
                      End Sub)

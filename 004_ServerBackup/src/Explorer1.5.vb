@@ -144,7 +144,7 @@ Partial Public Class Explorer1
     ''' </summary>
     Private Sub ClearControls()
         Text = "Manage Tasks"
-        TreeView_StartUpDirectoryChanged(ExpTree.StartDir.Desktop)
+        TreeView.StartUpDirectory = ExpTree.StartDir.Desktop
         ListView.Items.Clear()
 
         SELECTED_TASK_FILE = ""
@@ -717,6 +717,8 @@ Partial Public Class Explorer1
     Private Sub btnFTPSetup_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnFTPSetup.Click
         Dim FTPOptions1 As New ftpoptions
 
+        ' The dialog starts from the server in txtFTPServer, which holds the last one entered.
+        sFTPServer = txtFTPServer.Text
         If Trim(sFTPServer) = "" Then sFTPServer = "ftp://"
 
         FTPOptions1.txtFTPServer.Text = sFTPServer
@@ -739,7 +741,7 @@ Partial Public Class Explorer1
             Dim sOutVal As String = FTPOptions1.NewValues
             If sInVal <> sOutVal Then
                 ' The split must give three parts: server, user and password. The server goes to
-                ' txtFTPServer; sFTPServer itself is left as it was.
+                ' txtFTPServer, from which sFTPServer is read at the next FTP setup and on save.
                 Dim sAr() As String = Split(sOutVal, "*@!*")
                 txtFTPServer.Text = sAr(0)
                 sUsername = sAr(1)

@@ -230,6 +230,8 @@ Private Function FTPFileExists(ByVal fileUri As String, ByVal sFTPUsername As St
         response.Close()
     Catch ex As WebException
         Dim response As FtpWebResponse = DirectCast(ex.Response, FtpWebResponse)
+        ' A server that can't be reached gives no response.
+        If IsNothing(response) Then Throw
         If FtpStatusCode.ActionNotTakenFileUnavailable = response.StatusCode Then
             response.Close()
             Return False
@@ -257,6 +259,7 @@ Private Function FTPDirExists(ByVal sDir As String, ByVal sFTPUsername As String
         i = 0
     Catch ex As WebException
         Dim response As FtpWebResponse = DirectCast(ex.Response, FtpWebResponse)
+        If IsNothing(response) Then Return True
         If response.StatusCode = FtpStatusCode.ActionNotTakenFileUnavailable Then
             response.Close()
             Return False

@@ -421,7 +421,9 @@ Public Class _2StepBackupWizard
 
     Private Sub btnFTPSetup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFTPSetup.Click
         Dim dlg As New ftpoptions
-        ' A blank stored server is shown in the dialog as the bare scheme.
+        ' The dialog starts from the server in the text box, which holds the last one entered. A
+        ' blank server is shown in the dialog as the bare scheme.
+        sFTPServer = Me.txtFTPServer.Text
         If Trim(sFTPServer) = "" Then
             sFTPServer = "ftp://"
         End If
@@ -444,7 +446,7 @@ Public Class _2StepBackupWizard
             If sOLDValues.ToUpper <> sNewValues.ToUpper Then
                 ' This assumes NewValues splits into at least three fields: server, user,
                 ' password. The server goes only to the text box; sFTPServer is refreshed from it
-                ' in SaveFile.
+                ' at the next FTP setup and in SaveFile.
                 Dim saSearchControls() As String = Split(sNewValues, "*@!*")
                 Me.txtFTPServer.Text = saSearchControls(0)
                 sUsername = saSearchControls(1)

@@ -84,14 +84,14 @@ Partial Public Class restore
     Public Sub PopulateTreeView(ByVal sFile As String, Optional ByVal sBackupType As String = "")
         Try
             If sBackupType <> "" And sBackupType = "Copy" Then
-                ' Files that are not archives are listed as a single Copy node and are never
-                ' opened.
-                If Not Path.GetExtension(sFile).ToUpper = ".SBF" And Not Path.GetExtension(sFile).ToUpper = ".ZIP" And Not Path.GetExtension(sFile).ToUpper = ".RAR" And Not Path.GetExtension(sFile).ToUpper = ".GZ" Then
+                ' Files that are not zip archives, RAR and GZ included, are listed as a single
+                ' Copy node and are never opened.
+                If Not Path.GetExtension(sFile).ToUpper = ".SBF" And Not Path.GetExtension(sFile).ToUpper = ".ZIP" Then
                     PopulateTreeViewOtherFileTypes(sFile)
                     Return
                 End If
             ElseIf sBackupType = "" Then
-                If Not Path.GetExtension(sFile).ToUpper = ".SBF" And Not Path.GetExtension(sFile).ToUpper = ".ZIP" And Not Path.GetExtension(sFile).ToUpper = ".RAR" And Not Path.GetExtension(sFile).ToUpper = ".GZ" Then
+                If Not Path.GetExtension(sFile).ToUpper = ".SBF" And Not Path.GetExtension(sFile).ToUpper = ".ZIP" Then
                     PopulateTreeViewOtherFileTypes(sFile)
                     Return
                 End If
@@ -286,6 +286,7 @@ Partial Public Class restore
                     ' Asked by its time (MDTM), not its size: a server in ASCII mode refuses SIZE.
                     requestFileDateTime.Method = System.Net.WebRequestMethods.Ftp.GetDateTimestamp
                     Dim response As System.Net.FtpWebResponse = requestFileDateTime.GetResponse()
+                    response.Close()
                 Catch webEx As System.Net.WebException
                     Dim response As System.Net.FtpWebResponse = DirectCast(webEx.Response, System.Net.FtpWebResponse)
                     ' Only a 550 reply makes this False. Non-FTP URIs, a successful reply and any
@@ -335,13 +336,14 @@ Partial Public Class restore
     End Function
     Private Function DownloadFTPDirSubDirs(ByVal sourcePath As String, ByVal destPath As String) As String
         Dim sErrorMsg As String = ""
+        Dim streamReader As System.IO.StreamReader = Nothing
         Try
             Dim request As System.Net.FtpWebRequest = System.Net.WebRequest.Create(sourcePath)
 
 
             request.Credentials = New System.Net.NetworkCredential(sUsername, sPassword)
             request.Method = System.Net.WebRequestMethods.Ftp.ListDirectory
-            Dim streamReader = New System.IO.StreamReader(request.GetResponse().GetResponseStream())
+            streamReader = New System.IO.StreamReader(request.GetResponse().GetResponseStream())
             Dim sFilesList As String
             Dim bIsFile As Boolean
             Dim bIsDir As Boolean
@@ -357,12 +359,14 @@ Partial Public Class restore
                 bIsFile = FTPIsFile(sFTPBaseDir & sFTPDirRest)
                 bIsDir = FTPDirExists(sFTPBaseDir & sFTPDirRest)
                 If bIsFile = True Then
+                    Dim sDestFile As String = destPath & "\" & sFTPDirRest.Replace("/", "\")
 
                     ' The policy flags are tested in this order and only the first one set
-                    ' applies. With bRenameNewFiles set, nothing is done here.
+                    ' applies. With bRenameNewFiles set, the file is saved beside the existing one
+                    ' under the next free "name(NN)" name.
                     If System.IO.File.Exists(destPath & "\" & sFTPDirRest.Replace("/", "\")) = True Then
                         If bRenameNewFiles = True Then
-                            'Nothing
+                            sDestFile = RenameNewFile(sDestFile)
                         ElseIf bRestoreOnlyNotExisting = True Then
                             sLabelInfoMsg = "File " & sFTPDirRest & "already exists"
                             InvokeMethod(New MethodInvoker(AddressOf LabelInfoMsg), True)
@@ -391,9 +395,9 @@ Partial Public Class restore
                         End If
                     End If
                     ' The arguments are showUI False, a timeout of 36,000,000 ms (10 hours) and
-                    ' overwrite True. An existing target is therefore replaced even when no branch
-                    ' above deleted it.
-                    My.Computer.Network.DownloadFile(sFTPBaseDir & sFTPDirRest, destPath & "\" & sFTPDirRest.Replace("/", "\"), sUsername, sPassword, False, 36000000, True)
+                    ' overwrite True. With no policy set, an existing target is therefore replaced
+                    ' even though no branch above deleted it.
+                    My.Computer.Network.DownloadFile(sFTPBaseDir & sFTPDirRest, sDestFile, sUsername, sPassword, False, 36000000, True)
                     SetControlPropertyValue(lbInfo, "Text", "Copying file : " & sourcePath & sFilesList)
                     objlog.Write2LogFile("Copying file : " & sourcePath & sFilesList)
                 End If
@@ -431,6 +435,9 @@ Partial Public Class restore
             objlog.Write2LogFile("ERROR : " & sErrorMsg)
             Exit Try
 
+        Finally
+            ' The listing is closed on an early return and on an error as well.
+            If Not IsNothing(streamReader) Then streamReader.Close()
         End Try
         Return sErrorMsg
     End Function
@@ -445,7 +452,7 @@ Partial Public Class restore
         Try
 
             sFTPPathWork = sFTPPath
-            sFTPPathWork = sFTPPathWork.ToUpper.Replace("FTP://", "")
+            sFTPPathWork = Replace(sFTPPathWork, "FTP://", "", , , CompareMethod.Text)
             aFTPPaths = Split(sFTPPathWork, "/")
             sFTPPathWork = "ftp://" & aFTPPaths(0) & "/"
             sName = sFTPPathWork
@@ -453,7 +460,6 @@ Partial Public Class restore
                 sRestFTPPAth = sRestFTPPAth & aFTPPaths(i) & "/"
             Next
             If sRestFTPPAth.EndsWith("/") Then sRestFTPPAth = sRestFTPPAth.Substring(0, sRestFTPPAth.Length - 1)
-            sRestFTPPAth = sRestFTPPAth.ToLower
 
         Catch ex As Exception
 
@@ -468,7 +474,7 @@ Partial Public Class restore
             sName = ""
             sRestFTPPAth = ""
             Call GetFTPPaths(sSourceFile, sName, sRestFTPPAth)
-
+            Dim sDestFile As String = sTargetFile & "\" & sRestFTPPAth.Replace("/", "\")
 
             If FTPIsFile(sSourceFile) = True Then
                 ' With the second FTP target enabled, existence is checked on that server with the
@@ -483,9 +489,9 @@ Partial Public Class restore
                             objlog.Write2LogFile("File " & Path.GetFileName(sSourceFile) & "already exists")
                             Return ""
                         ElseIf bOverwriteIfOlder = True Then
-                            Dim dFTPFileDateTime As Date = FTPFileDate(sSourceFile, sFTPUsername2, sFTPPassword2)
+                            Dim dFTPFileDateTime As Date = FTPFileDate(sSourceFile, sUsername, sPassword)
                             Dim Finfo As FileInfo = New FileInfo(sTargetFile & "\" & sRestFTPPAth.Replace("/", "\"))
-                            If Finfo.LastWriteTime > dFTPFileDateTime Then
+                            If Finfo.LastWriteTime < dFTPFileDateTime Then
                                 System.IO.File.SetAttributes(sTargetFile & "\" & sRestFTPPAth.Replace("/", "\"), FileAttributes.Normal)
                                 System.IO.File.Delete(sTargetFile & "\" & sRestFTPPAth.Replace("/", "\"))
                             Else
@@ -499,7 +505,7 @@ Partial Public Class restore
                 Else
                     If System.IO.File.Exists(sTargetFile & "\" & sRestFTPPAth.Replace("/", "\")) = True Then
                         If bRenameNewFiles = True Then
-                            'Nothing
+                            sDestFile = RenameNewFile(sDestFile)
                         ElseIf bRestoreOnlyNotExisting = True Then
                             sLabelInfoMsg = "File " & Path.GetFileName(sSourceFile) & "already exists"
                             InvokeMethod(New MethodInvoker(AddressOf LabelInfoMsg), True)
@@ -522,7 +528,7 @@ Partial Public Class restore
                 End If
                 ' The download settings match DownloadFTPDirSubDirs: UI shown, 10 hour timeout,
                 ' overwrite on.
-                My.Computer.Network.DownloadFile(sSourceFile, sTargetFile & "\" & sRestFTPPAth.Replace("/", "\"), sUsername, sPassword, False, 36000000, True)
+                My.Computer.Network.DownloadFile(sSourceFile, sDestFile, sUsername, sPassword, False, 36000000, True)
                 SetControlPropertyValue(lbInfo, "Text", "Copying file: " & sSourceFile)
                 objlog.Write2LogFile("Copying file: " & sSourceFile)
                 InvokeMethod(New MethodInvoker(AddressOf ProgressPerformStep), True)
@@ -562,6 +568,7 @@ Partial Public Class restore
 
         Catch webEx As System.Net.WebException
             Dim resp As System.Net.FtpWebResponse = DirectCast(webEx.Response, System.Net.FtpWebResponse)
+            If IsNothing(resp) Then Return True
             ' Only a 550 reply means the directory is missing; other errors still return True. The
             ' "/" appended above makes the listing target the directory itself.
             If resp.StatusCode = System.Net.FtpStatusCode.ActionNotTakenFileUnavailable Then
@@ -580,10 +587,11 @@ Partial Public Class restore
             ' Asked by its time (MDTM), not its size: a server in ASCII mode refuses SIZE.
             requestFileDateTime.Method = System.Net.WebRequestMethods.Ftp.GetDateTimestamp
             Dim response As System.Net.FtpWebResponse = requestFileDateTime.GetResponse()
+            response.Close()
         Catch webEx As System.Net.WebException
             Dim response As System.Net.FtpWebResponse = DirectCast(webEx.Response, System.Net.FtpWebResponse)
             ' As in FTPIsFile, only a 550 reply means the file is absent.
-            If System.Net.FtpStatusCode.ActionNotTakenFileUnavailable = response.StatusCode Then
+            If Not IsNothing(response) AndAlso System.Net.FtpStatusCode.ActionNotTakenFileUnavailable = response.StatusCode Then
                 Return False
             End If
         End Try
@@ -597,12 +605,13 @@ Partial Public Class restore
             requestFileDateTime.Method = System.Net.WebRequestMethods.Ftp.GetDateTimestamp
             Dim response As System.Net.FtpWebResponse = requestFileDateTime.GetResponse()
             dFTPDateTime = response.LastModified
+            response.Close()
         Catch webEx As System.Net.WebException
             'In this case the MDTM returned an error
             Dim response As System.Net.FtpWebResponse = DirectCast(webEx.Response, System.Net.FtpWebResponse)
             ' New Date equals Date.MinValue, so a WebException with any status also yields
             ' MinValue.
-            If System.Net.FtpStatusCode.ActionNotTakenFileUnavailable = response.StatusCode Then
+            If Not IsNothing(response) AndAlso System.Net.FtpStatusCode.ActionNotTakenFileUnavailable = response.StatusCode Then
                 Return Date.MinValue
             End If
         End Try

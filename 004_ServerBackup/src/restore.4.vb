@@ -28,6 +28,7 @@ Partial Public Class restore
             request.Method = "DELE"
 
             Dim response As FtpWebResponse = request.GetResponse
+            response.Close()
 
         Catch ex As Exception
             Dim strMsg As String = "Failed to delete existing file from FTP Server. Filename : " & sFile & " - ERROR : " & ex.Message
@@ -131,9 +132,9 @@ Partial Public Class restore
                     ' The remote target keeps the item's relative path, while the local file is
                     ' read from the catalogue path built above.
                     If arrItem(1).EndsWith("/") Then
-                        Copy2FTP(arrItem(1), True)
+                        If Not Copy2FTP(arrItem(1), True) Then blnRet = False
                     Else
-                        Copy2FTP(strTmp, False, arrItem(1))
+                        If Not Copy2FTP(strTmp, False, arrItem(1)) Then blnRet = False
                     End If
 
                     ' The progress bar advances once per entry, whether the copy succeeded, was
@@ -187,6 +188,7 @@ Partial Public Class restore
 
         Catch e As Exception
             Dim strMsg As String = "ERROR : message=" & e.Message & " , source=" & e.Source
+            If Not IsNothing(objlog) Then objlog.Write2LogFile(strMsg)
         End Try
         Return arDirsAndFiles
     End Function
@@ -300,6 +302,9 @@ Partial Public Class restore
         Catch yikes As Exception
             blnRet = False
             Dim strMsg As String = "ERROR : message=" & yikes.Message & " , source=" & yikes.Source
+            sLabelInfoMsg = strMsg
+            InvokeMethod(AddressOf LabelInfoMsg, True)
+            objlog.Write2LogFile(strMsg)
         End Try
 
         Return blnRet
@@ -353,6 +358,8 @@ Partial Public Class restore
             If Not ImageList1.Images.ContainsKey(strImageName) Then
                 ImageList1.Images.Add(strImageName, icoIcon)
             End If
+            ' The image list keeps its own copy, so the shell's icon handle is freed here.
+            DestroyIcon(shfi.hIcon)
             Return ImageList1.Images.IndexOfKey(strImageName)
 
         Catch ex As Exception

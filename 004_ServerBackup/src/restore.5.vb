@@ -374,7 +374,7 @@ Partial Public Class restore
                     ' matching list has entries.
                     If rbRestore2FTP.Checked Then
                         If arFTP2Restore.Count > 0 Then 'if is setup for restore to FTP
-                            Upload2FTP()
+                            If Not Upload2FTP() Then sLogResult = "FTP upload error!"
                         End If
                     ElseIf arItems2Rename.Count > 0 Then  'if renamed option was choosed
                         MoveAndRenameNewFiles()

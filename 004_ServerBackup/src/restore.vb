@@ -71,6 +71,7 @@ Partial Public Class restore
                  ByVal dwFileAttributes As Integer, _
                  ByRef psfi As SHFILEINFO, ByVal cbFileInfo As Integer, _
                  ByVal uFlags As Integer) As IntPtr
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
 
     ''' <summary>
     ''' These flags are combined with Or. SHGFI_LARGEICON is zero, so a large icon results whenever
