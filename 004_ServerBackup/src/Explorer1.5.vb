@@ -145,6 +145,7 @@ Partial Public Class Explorer1
     Private Sub ClearControls()
         Text = "Manage Tasks"
         TreeView.StartUpDirectory = ExpTree.StartDir.Desktop
+        lvAddedData.Items.Clear()
         ListView.Items.Clear()
 
         SELECTED_TASK_FILE = ""
